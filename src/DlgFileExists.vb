@@ -77,7 +77,7 @@ Public Class DlgFileExists
 
         Try
 
-            Dim newImg As Image = Image.FromFile(filename)
+            Dim newImg As Image = Image.FromFile(Path.GetFullPath(filename))
 
             Dim maxWidth As Integer = pic.Width
             Dim maxHeight As Integer = pic.Height

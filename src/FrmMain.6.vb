@@ -7,10 +7,6 @@ Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Action code for SystemParametersInfo that sets the desktop wallpaper.
-    ''' </summary>
-    Private Const SPI_SETDESKWALLPAPER As Integer = 20
-    ''' <summary>
     ''' Field order X then Y mirrors the Win32 POINT layout that ScreenToClient works on.
     ''' </summary>
     Public Structure POINTAPI
@@ -46,7 +42,7 @@ Partial Public Class FrmMain
                 Dim bm As Bitmap = e.Data.GetData("System.Drawing.Bitmap", True)
                 Dim tmpFile As String = GetFirstAvailableFileName(WALLPAPER_DIRECTORY & "\" & DRAGDROPFILENAME, True)
                 ' Always written as JPEG, whatever format the dragged bitmap came from.
-                bm.Save(tmpFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                bm.Save(Path.GetFullPath(tmpFile), System.Drawing.Imaging.ImageFormat.Jpeg)
                 AddFiles(New String() {tmpFile}, fncat, False)
             Else
                 Beep()
@@ -244,7 +240,7 @@ Partial Public Class FrmMain
                 Dim dlg As New DlgNewFileName(tmpFile, WALLPAPER_DIRECTORY, ext, Nothing, Nothing, True)
                 If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     Dim f As String = WALLPAPER_DIRECTORY & "\" & dlg.FileName
-                    img.Save(f, System.Drawing.Imaging.ImageFormat.Bmp)
+                    img.Save(Path.GetFullPath(f), System.Drawing.Imaging.ImageFormat.Bmp)
                     AddFiles(New String() {f}, fncat, False)
                 End If
             Else
@@ -281,14 +277,14 @@ Partial Public Class FrmMain
             ' is always the BMP at CURRENT_WALLPAPER_PATH.
             Dim bm As Bitmap
             Try
-                bm = Image.FromFile(w.Filename)
+                bm = Image.FromFile(Path.GetFullPath(w.Filename))
                 If s.DrawCalendar Then
                     'alter the bitmap as described by the file information
                     bm = GetScreenBitmap(bm, w.Position, w.CustomRectangle, w.CustomBackColor)
                     System.GC.Collect() 'Bug in GDI+ ? : Collecting unused objects is necessary, because GDI+ thinks they are always used. This is not the most optimal solution, but I'm not aware of any other.
                     System.GC.WaitForPendingFinalizers()
                 End If
-                bm.Save(CURRENT_WALLPAPER_PATH, System.Drawing.Imaging.ImageFormat.Bmp)
+                bm.Save(Path.GetFullPath(CURRENT_WALLPAPER_PATH), System.Drawing.Imaging.ImageFormat.Bmp)
             Catch ex As Exception
                 MessageBox.Show("Could not set wallpaper." & vbNewLine & _
                                 "Error loading image: """ & w.Filename & """", PROGRAMNAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

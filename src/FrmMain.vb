@@ -50,6 +50,7 @@ End Class
 <Serializable()> _
 Public Class Category
     Inherits TreeNode 'basically the name of the category :)
+    Implements System.Runtime.Serialization.ISerializable
     ''' <summary>
     ''' Builds a new collection on each call from direct children of exact type Wallpaper;
     ''' adding to it does not change the tree.
@@ -85,6 +86,13 @@ Public Class Category
             Return MyBase.Text
         End Get
     End Property
+
+    ''' <summary>
+    ''' Writes what the deserialization constructor reads (Mono's TreeNode writes other names).
+    ''' </summary>
+    Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
+        SerializeTreeNode(Me, info)
+    End Sub
 
     Public Sub addChildCategory(ByVal cat As Category)
         Nodes.Add(cat)

@@ -287,6 +287,17 @@ Module ModShared
         Dim dir As String = IO.Path.GetDirectoryName(path)
         Return dir & "\" & "~" & shortPath
     End Function
+    ''' <summary>Writes a tree node under the names .NET's TreeNode uses, which the deserialization
+    ''' constructors of Category, Wallpaper, DownloadCategory and DownloadWallpaper read.</summary>
+    Public Sub SerializeTreeNode(ByVal node As TreeNode, ByVal info As System.Runtime.Serialization.SerializationInfo)
+        info.AddValue("Text", node.Text)
+        info.AddValue("IsChecked", node.Checked)
+        info.AddValue("ChildCount", node.Nodes.Count)
+        For i As Integer = 0 To node.Nodes.Count - 1
+            info.AddValue("children" & i, node.Nodes(i), GetType(TreeNode))
+        Next
+        info.AddValue("UserData", node.Tag)
+    End Sub
     ''' <summary>Return all wallpapers that are children/subchildren of given category</summary>
     ''' <param name="c">Category for wallpapers</param>
     ''' <param name="needsToBeChecked">If true returns only the checked wallpapers</param>
@@ -375,6 +386,28 @@ Module ModShared
         Catch ex As Exception
             Throw ex
         End Try
+    End Function
+    ''' <summary>Downloads url through FrmMain.objInet into dest (TrySaveFile), showing the progress
+    ''' on bar. Returns OK when saved, Cancel when isCancelled turns True, the server can't be
+    ''' reached or the file can't be saved.</summary>
+    Public Function DownloadToFile(ByVal url As String, ByVal dest As String, ByVal bar As ProgressBar, ByVal isCancelled As Func(Of Boolean)) As DialogResult
+        Dim done As Integer = 0
+        Dim data As Byte()
+        Try
+            data = HTTPGetBytes(url, FrmMain.objInet, Function(bytesDownloaded As Integer, totalBytes As Integer)
+                                                          done += bytesDownloaded
+                                                          If totalBytes > 0 Then
+                                                              bar.Maximum = totalBytes
+                                                              bar.Value = Math.Min(done, totalBytes)
+                                                          End If
+                                                          Return isCancelled()
+                                                      End Function)
+        Catch ex As Exception
+            MessageBox.Show("Could not contact the server, please make sure you are connected to the internet and try again.", PROGRAMNAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return DialogResult.Cancel
+        End Try
+        If isCancelled() OrElse data Is Nothing OrElse Not TrySaveFile(data, dest, True) Then Return DialogResult.Cancel
+        Return DialogResult.OK
     End Function
     ''' <summary>Posts and/or gets string data from specified url</summary>
     ''' <param name="url">Url to execute</param>

@@ -1,9 +1,18 @@
 Imports System.Runtime.Serialization
 Imports System.Web
 
+''' <summary>
+''' Arguments for DownloadFile's default PaddedKey property: DimentionsFormated pads the size to
+''' the width GetSizesString uses.
+''' </summary>
+Public Enum FieldNames
+    DimentionsFormated = 9
+End Enum
+
 <Serializable()> _
 Public Class DownloadWallpaper
     Inherits TreeNode
+    Implements System.Runtime.Serialization.ISerializable
 
     '*** FUNCTIONS
     Public Overrides Function Clone() As Object
@@ -112,7 +121,7 @@ Public Class DownloadWallpaper
         End Get
     End Property
 
-    Public ReadOnly Property GetAllFiles(ByVal sortAscending As Boolean) As List(Of DownloadFile)
+    Public ReadOnly Property GetAllFiles(Optional ByVal sortAscending As Boolean = True) As List(Of DownloadFile)
         Get
             Dim list As New List(Of DownloadFile)
             For Each f As DownloadFile In MyInfo.downloadfiles.Values
@@ -153,6 +162,13 @@ Public Class DownloadWallpaper
         MyClass.New(info.GetString("Text"), "", Wallpaper.enumWallpaperPosition.Stretch, 0, 0, 0, 0, &HFFFFFF)
         Dim dwnwp As DownloadWallpaperInfo = DirectCast(info.GetValue("UserData", GetType(DownloadWallpaperInfo)), DownloadWallpaperInfo)
         Tag = dwnwp
+    End Sub
+
+    ''' <summary>
+    ''' Writes what the deserialization constructor reads (Mono's TreeNode writes other names).
+    ''' </summary>
+    Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
+        SerializeTreeNode(Me, info)
     End Sub
 
     Public Overloads Property Text() As String
@@ -279,6 +295,7 @@ End Class
 <Serializable()> _
 Public Class DownloadCategory
     Inherits TreeNode
+    Implements System.Runtime.Serialization.ISerializable
 
     '*** FUNCTIONS
     Public Sub addChildDownloadCategory(ByVal cat As DownloadCategory)
@@ -311,6 +328,13 @@ Public Class DownloadCategory
                 End If
             Next
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes what the deserialization constructor reads (Mono's TreeNode writes other names).
+    ''' </summary>
+    Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
+        SerializeTreeNode(Me, info)
     End Sub
 
     Public Overloads Property Text() As String

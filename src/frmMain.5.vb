@@ -228,7 +228,7 @@ Partial Public Class FrmMain
             Dim w As Wallpaper = trvWallpaper.SelectedNode
 
             Try
-                Dim img As Image = System.Drawing.Image.FromFile(w.Filename)
+                Dim img As Image = System.Drawing.Image.FromFile(IO.Path.GetFullPath(w.Filename))
                 ' Format and size are taken from the file's own image before ScreenPreview swaps
                 ' img for a composed bitmap. The info labels then show the file's real dimensions.
                 currentImagePixelFormat = img.PixelFormat
