@@ -79,6 +79,14 @@ Partial Public Class FrmMain
 
 #End Region
 
+    ''' <summary>
+    ''' Registers the boot start: the Run value starts LAUNCH_PATH with -atboottime, and
+    ''' InitApplication then decides with LaunchOnBoot whether a boot start goes on.
+    ''' </summary>
+    Private Sub RegisterBootStart()
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").SetValue(REGISTER_RUN_VALUE_NAME, """" & LAUNCH_PATH & """ -atboottime")
+    End Sub
+
 #Region " Windows Form Designer generated code "
 
     ''' <summary>

@@ -39,6 +39,7 @@ Partial Public Class FrmMain
 
         ' inspect parameters
         ProcessParameters()
+        RegisterBootStart()
 
         ' import settings
         s = Settings.getInstance
