@@ -302,7 +302,18 @@ Partial Public Class FrmMain
         tsLastWallpaper.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Tells the desktop how to place the picture: WallpaperStyle 0 centres (with TileWallpaper 1,
+    ''' tiles), 2 stretches, 6 fits. A custom position is drawn into the bitmap, so it is centred.
+    ''' </summary>
     Private Sub SetWallpaperPosition(ByVal position As Wallpaper.enumWallpaperPosition)
+        Dim style As String = "0"
+        If position = Wallpaper.enumWallpaperPosition.Stretch Then style = "2"
+        If position = Wallpaper.enumWallpaperPosition.Zoom Then style = "6"
+        Dim key As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+        key.SetValue("WallpaperStyle", style)
+        key.SetValue("TileWallpaper", If(position = Wallpaper.enumWallpaperPosition.Tile, "1", "0"))
+        key.Close()
     End Sub
 
     Private Sub tmrNewVersion_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrNewVersion.Tick

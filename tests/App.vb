@@ -69,6 +69,7 @@ Public Module App
         Run(f, "FrmMain_ListChanged")
         SetField(f, "randomizeList", Run(f, "getAllWallpapers", True))
         Run(f, "SetRandomizeTimerInterval")
+        s.LastRandomizeTimestamp = UnixTimestamp(Date.Now)
         f.tmrRandomize.Enabled = s.RandomizerIsEnabled
         f.grpWallpapers.AllowDrop = True
         Application.AddMessageFilter(f)

@@ -5,6 +5,11 @@
 Public Module Dialogs
     Private ReadOnly handlers As New Queue(Of Action(Of Form))
     Private ReadOnly seen As New List(Of Form)
+    ''' <summary>
+    ''' Every dialog answered stays reachable: Mono's Form finalizer detaches the form from its
+    ''' owner and lays the owner out, which crashes once the owner's fonts are finalized.
+    ''' </summary>
+    Private ReadOnly kept As New List(Of Form)
     Private WithEvents timer As New Timer With {.Interval = 50}
     Private unexpected As String = Nothing
 
@@ -47,6 +52,7 @@ Public Module Dialogs
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.Visible AndAlso f.Modal AndAlso Not seen.Contains(f) Then
                 seen.Add(f)
+                kept.Add(f)
                 Log.Add(f.Text & "|" & TextOf(f))
                 If handlers.Count = 0 Then
                     If unexpected Is Nothing Then unexpected = f.GetType().Name & " " & f.Text & "|" & TextOf(f)
@@ -79,6 +85,16 @@ Public Module Dialogs
         Return Sub(f)
                    Find(Of TextBox)(f).Text = text
                    Find(Of Button)(f, caption).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Chooses these files in Mono's file dialog and clicks Open.</summary>
+    Public Function Choose(ByVal ParamArray paths() As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim names As String = String.Join(" ", paths.Select(Function(p) """" & IO.Path.GetFullPath(p) & """"))
+                   If paths.Length = 1 Then names = IO.Path.GetFullPath(paths(0))
+                   f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = names
+                   Find(Of Button)(f, "Open").PerformClick()
                End Sub
     End Function
 

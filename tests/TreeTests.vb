@@ -41,12 +41,12 @@ Public Class TreeTests
         Eq(4, examples.Nodes.Count, "wallpaper removed")
         ' a file another list uses stays
         Check(ListManager.getInstance.CloneList("Default", "Copy"), "clone")
-        Dim shared As Wallpaper = CType(examples.Nodes(0), Wallpaper)
-        f.trvWallpaper.SelectedNode = shared
+        Dim sharedWallpaper As Wallpaper = CType(examples.Nodes(0), Wallpaper)
+        f.trvWallpaper.SelectedNode = sharedWallpaper
         Dialogs.Expect(Press("Yes"))
         f.btnRemoveFile.PerformClick()
-        Check(IO.File.Exists(shared.Filename), "shared file kept")
-        Eq(3, examples.Nodes.Count, "shared wallpaper removed")
+        Check(IO.File.Exists(sharedWallpaper.Filename), "sharedWallpaper file kept")
+        Eq(3, examples.Nodes.Count, "sharedWallpaper wallpaper removed")
         ' removing a category removes all below it
         f.trvWallpaper.SelectedNode = examples
         Dialogs.Expect(Press("Yes"))
