@@ -31,6 +31,10 @@ Public Module Dialogs
         timer.Start()
     End Sub
 
+    Public Function Problem() As String
+        Return unexpected
+    End Function
+
     Public Sub CheckDone()
         If unexpected IsNot Nothing Then Throw New Exception("unexpected dialog: " & unexpected)
         If handlers.Count > 0 Then Throw New Exception(handlers.Count & " expected dialog(s) never came")
@@ -59,7 +63,15 @@ Public Module Dialogs
                     f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
                 Else
                     Dim h As Action(Of Form) = handlers.Dequeue()
-                    f.BeginInvoke(New MethodInvoker(Sub() h(f)))
+                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                        Try
+                                                            h(f)
+                                                            ' a dialog that stays open (a refused entry) is answered again
+                                                            If f.DialogResult = DialogResult.None Then seen.Remove(f)
+                                                        Catch ex As Exception
+                                                            unexpected = "answering " & f.Text & ": " & ex.ToString()
+                                                        End Try
+                                                    End Sub))
                 End If
                 Exit Sub
             End If

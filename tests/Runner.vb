@@ -12,7 +12,7 @@ End Class
 ''' thread, each from a clean start, and ends with "N passed, N failed".
 ''' </summary>
 Public Module Runner
-    Private Const TEST_SECONDS As Integer = 120
+    Private Const TEST_SECONDS As Integer = 60
     Private passed As Integer = 0
     Private failed As Integer = 0
     Private current As String = ""
@@ -57,7 +57,7 @@ Public Module Runner
             Thread.Sleep(1000)
             If current <> "" AndAlso (DateTime.Now - started).TotalSeconds > TEST_SECONDS Then
                 failed += 1
-                Console.WriteLine("FAIL " & current & ": no end after " & TEST_SECONDS & " s; open forms: " & Dialogs.Describe())
+                Console.WriteLine("FAIL " & current & ": no end after " & TEST_SECONDS & " s; open forms: " & Dialogs.Describe() & "; " & Dialogs.Problem())
                 Finish()
             End If
         Loop
