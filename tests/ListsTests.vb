@@ -1,0 +1,37 @@
+''' <summary>Job 12: My Wallpaper Lists (DlgLists) and the names DlgNewFileName refuses.</summary>
+Public Class ListsTests
+
+    Private Function Lists(ByVal d As Form) As ListBox
+        Return CType(d, DlgLists).lstLists
+    End Function
+
+    Private Function SelectAnd(ByVal name As String, ByVal caption As String) As Action(Of Form)
+        Return Sub(d)
+                   Lists(d).ClearSelected()
+                   Lists(d).SelectedItem = name
+                   Find(Of Button)(d, caption).PerformClick()
+               End Sub
+    End Function
+
+    <Test>
+    Public Sub NewCloneRenameOpenAndDelete()
+        Dim f As FrmMain = Start()
+        Dim lm As ListManager = ListManager.getInstance
+        ' new: an empty name, a "~" and a taken name are refused
+        Dialogs.Expect(Press("New"), Enter(""), Says("Please enter"), Enter("my~list"), Says("""~"""), Enter("Default"), Says("already taken"), Enter("Holiday"), Press("Cancel"))
+        f.mnuMyLists.PerformClick()
+        Check(lm.ListNames.Contains("Holiday") AndAlso IO.File.Exists(LISTS_DIRECTORY & "\Holiday"), "new list")
+        ' clone the default list, rename the clone, open it
+        Dialogs.Expect(SelectAnd("Default", "Clone"), Enter("Copy"), SelectAnd("Copy", "Rename"), Enter("Copy2"), SelectAnd("Copy2", "Open"))
+        f.mnuMyLists.PerformClick()
+        Eq("Copy2", Settings.getInstance.LastFileName, "opened list")
+        Eq("Wallpapers - Copy2", f.grpWallpapers.Text, "title")
+        Eq(5, f.trvWallpaper.Nodes(0).Nodes.Count, "tree shows the opened list")
+        Check(Not lm.ListNames.Contains("Copy"), "renamed away")
+        ' delete: the current list is refused, another goes
+        Dialogs.Expect(SelectAnd("Copy2", "Delete"), Says("Cannot delete the current wallpaper list!"), SelectAnd("Holiday", "Delete"), Press("Cancel"))
+        f.mnuMyLists.PerformClick()
+        Check(lm.ListNames.Contains("Copy2") AndAlso Not lm.ListNames.Contains("Holiday"), "only Holiday deleted")
+        Check(Not IO.File.Exists(LISTS_DIRECTORY & "\Holiday"), "its file gone")
+    End Sub
+End Class
