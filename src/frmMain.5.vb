@@ -23,7 +23,7 @@ Partial Public Class FrmMain
     ''' Minimizing hides the window to the notification area. Any other move records the state that
     ''' tsOpen restores.
     ''' </summary>
-    Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
+    Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move, Me.Deactivate
         If WindowState = FormWindowState.Minimized Then
             Hide()
             ntfRandomizer.Visible = True

@@ -18,6 +18,8 @@ Public Module App
             f.Dispose()
         Next
         BrireRix.My.MyProject.Forms.FrmMain = Nothing
+        ' a quit that Application.Exit posted ends this loop, not the next test's dialogs
+        WaitFor(Function() True, "the message queue")
         For Each t As System.Type In {GetType(Settings), GetType(ListManager), GetType(EventNotifier)}
             t.GetField("mInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Next

@@ -118,13 +118,20 @@ Public Module Dialogs
                End Sub
     End Function
 
-    ''' <summary>Pumps messages until the condition holds, or fails after the time given.</summary>
+    ''' <summary>
+    ''' Runs a message loop (message filters and posted events included, which Mono's DoEvents
+    ''' leaves out) until the condition holds, or fails after the time given.
+    ''' </summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String, Optional ByVal seconds As Integer = 20)
         Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
-        Do Until condition()
-            If DateTime.Now > until Then Throw New Exception("timed out waiting for " & what & "; open forms: " & Describe())
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Dim ctx As New ApplicationContext
+        Dim poll As New Timer With {.Interval = 50}
+        AddHandler poll.Tick, Sub()
+                                  If condition() OrElse DateTime.Now > until Then ctx.ExitThread()
+                              End Sub
+        poll.Start()
+        Application.Run(ctx)
+        poll.Dispose()
+        If Not condition() Then Throw New Exception("timed out waiting for " & what & "; open forms: " & Describe())
     End Sub
 End Module
