@@ -7,6 +7,9 @@ Imports System.Reflection
 Public Module App
     Private Const ANY As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
 
+    ''' <summary>Processes a test started, ended when the run ends.</summary>
+    Public ReadOnly Children As New List(Of Process)
+
     ''' <summary>The program's folder: Application.StartupPath of this test program.</summary>
     Public ReadOnly Dir As String = Application.StartupPath
 

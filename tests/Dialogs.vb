@@ -16,6 +16,19 @@ Public Module Dialogs
     ''' <summary>"title|text" of every dialog answered, newest last.</summary>
     Public ReadOnly Log As New List(Of String)
 
+    Private ReadOnly passing As New Dictionary(Of Action(Of Form), System.Type)
+
+    ''' <summary>
+    ''' Lets a dialog of this type that closes by itself (a download) run; one that came and went
+    ''' between two ticks is passed over.
+    ''' </summary>
+    Public Function Passes(Of T As Form)() As Action(Of Form)
+        Dim a As Action(Of Form) = Sub(f)
+                                   End Sub
+        passing(a) = GetType(T)
+        Return a
+    End Function
+
     Public Sub Expect(ByVal ParamArray answers() As Action(Of Form))
         For Each a As Action(Of Form) In answers
             handlers.Enqueue(a)
@@ -37,7 +50,7 @@ Public Module Dialogs
 
     Public Sub CheckDone()
         If unexpected IsNot Nothing Then Throw New Exception("unexpected dialog: " & unexpected)
-        If handlers.Count > 0 Then Throw New Exception(handlers.Count & " expected dialog(s) never came")
+        If handlers.Any(Function(h) Not passing.ContainsKey(h)) Then Throw New Exception("expected dialog(s) never came")
     End Sub
 
     ''' <summary>The text a message box shows, or a form's title.</summary>
@@ -58,6 +71,9 @@ Public Module Dialogs
                 seen.Add(f)
                 kept.Add(f)
                 Log.Add(f.Text & "|" & TextOf(f))
+                Do While handlers.Count > 0 AndAlso passing.ContainsKey(handlers.Peek()) AndAlso passing(handlers.Peek()) IsNot f.GetType()
+                    handlers.Dequeue()
+                Loop
                 If handlers.Count = 0 Then
                     If unexpected Is Nothing Then unexpected = f.GetType().Name & " " & f.Text & "|" & TextOf(f)
                     f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
@@ -67,7 +83,7 @@ Public Module Dialogs
                                                         Try
                                                             h(f)
                                                             ' a dialog that stays open (a refused entry) is answered again
-                                                            If f.DialogResult = DialogResult.None Then seen.Remove(f)
+                                                            If f.DialogResult = DialogResult.None AndAlso Not passing.ContainsKey(h) Then seen.Remove(f)
                                                         Catch ex As Exception
                                                             unexpected = "answering " & f.Text & ": " & ex.ToString()
                                                         End Try
@@ -130,7 +146,10 @@ Public Module Dialogs
                                   If condition() OrElse DateTime.Now > until Then ctx.ExitThread()
                               End Sub
         poll.Start()
-        Application.Run(ctx)
+        ' a quit posted by Application.Exit ends a loop early: run another
+        Do
+            Application.Run(ctx)
+        Loop Until condition() OrElse DateTime.Now > until
         poll.Dispose()
         If Not condition() Then Throw New Exception("timed out waiting for " & what & "; open forms: " & Describe())
     End Sub

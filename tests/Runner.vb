@@ -46,6 +46,9 @@ Public Module Runner
     End Sub
 
     Private Sub Finish()
+        For Each p As Process In App.Children.Where(Function(x) Not x.HasExited)
+            p.Kill()
+        Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Console.Out.Flush()
         Environment.Exit(If(failed = 0, 0, 1))
