@@ -45,13 +45,16 @@ Public Module Runner
         Finish()
     End Sub
 
+    Private Declare Sub ExitNow Lib "libc" Alias "_exit" (ByVal status As Integer)
+
     Private Sub Finish()
         For Each p As Process In App.Children.Where(Function(x) Not x.HasExited)
             p.Kill()
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Console.Out.Flush()
-        Environment.Exit(If(failed = 0, 0, 1))
+        ' _exit skips the finalizers, which on Mono lay out forms whose fonts are already gone
+        ExitNow(If(failed = 0, 0, 1))
     End Sub
 
     ''' <summary>A test that hangs (a dialog nobody answers) ends the run instead of CI.</summary>
