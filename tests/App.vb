@@ -23,9 +23,7 @@ Public Module App
         BrireRix.My.MyProject.Forms.FrmMain = Nothing
         ' a quit that Application.Exit posted ends this loop, not the next test's dialogs
         WaitFor(Function() True, "the message queue")
-        For Each t As System.Type In {GetType(Settings), GetType(ListManager), GetType(EventNotifier)}
-            t.GetField("mInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-        Next
+        Forget(GetType(Settings), GetType(ListManager), GetType(EventNotifier))
         For Each d As String In {WALLPAPER_DIRECTORY, LISTS_DIRECTORY, MY_TEMP_FOLDER}
             If IO.Directory.Exists(d) Then IO.Directory.Delete(d, True)
         Next
@@ -33,6 +31,13 @@ Public Module App
             IO.File.Delete(f)
         Next
         Environment.SetEnvironmentVariable("STANDIN_LOG", Dir & "/standin.log")
+    End Sub
+
+    ''' <summary>Drops these singletons, so the next getInstance reads them from disk again.</summary>
+    Public Sub Forget(ByVal ParamArray singletons() As System.Type)
+        For Each t As System.Type In singletons
+            t.GetField("mInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        Next
     End Sub
 
     ''' <summary>What the stand-ins in stubs/ reported during this test.</summary>

@@ -29,9 +29,7 @@ Public Class PictureTests
         inner.Checked = True
         Dim before As String = Describe(f.trvWallpaper.Nodes)
         Check(ListManager.getInstance.SaveCurrentList(), "saved")
-        For Each t As System.Type In {GetType(Settings), GetType(ListManager)}
-            t.GetField("mInstance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
-        Next
+        Forget(GetType(Settings), GetType(ListManager))
         Eq(before, Describe(ListManager.getInstance.OpenList("Default")), "list read back")
     End Sub
 

@@ -2,7 +2,7 @@
 Public Class SettingsTests
 
     Private Function Reloaded() As Settings
-        GetType(Settings).GetField("mInstance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Forget(GetType(Settings))
         Return Settings.getInstance
     End Function
 

@@ -79,7 +79,7 @@ Public Class WindowTests
                            t.btnClose.PerformClick()
                        End Sub)
         f.mnuTips.PerformClick()
-        GetType(Settings).GetField("mInstance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Forget(GetType(Settings))
         Check(Not Settings.getInstance.ShowStartupTips, "tips turned off, saved at once")
     End Sub
 
