@@ -346,7 +346,7 @@ Partial Public Class FrmMain
     Private Sub doRecursiveSetPosition(ByVal c As Category, ByVal p As Wallpaper.enumWallpaperPosition, Optional ByVal customOffsetX As Integer = 0, Optional ByVal customOffsetY As Integer = 0, Optional ByVal customWidth As Integer = 0, Optional ByVal customHeight As Integer = 0)
         For Each n As TreeNode In c.Nodes
             If n.GetType Is GetType(Category) Then
-                doRecursiveSetPosition(n, p, 0, 0, 0, 0)
+                doRecursiveSetPosition(n, p, customOffsetX, customOffsetY, customWidth, customHeight)
             ElseIf n.GetType Is GetType(Wallpaper) Then
                 Dim w As Wallpaper = n
                 If p = Wallpaper.enumWallpaperPosition.Custom Then
@@ -457,6 +457,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        SaveCurrentList()
     End Sub
 
     Private Sub ShutDown()

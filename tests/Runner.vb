@@ -74,6 +74,6 @@ Public Module Runner
     End Sub
 
     Public Sub Eq(ByVal expected As Object, ByVal actual As Object, ByVal what As String)
-        If Not Object.Equals(expected, actual) Then Throw New Exception(what & ": expected <" & CStr(expected) & "> but was <" & CStr(actual) & ">")
+        If Not Object.Equals(expected, actual) Then Throw New Exception(String.Format("{0}: expected <{1}> but was <{2}>", what, expected, actual))
     End Sub
 End Module

@@ -46,6 +46,21 @@ Public Class WallpaperTests
         Eq(Wallpaper.enumWallpaperPosition.Custom, Run(w, "get_Position"), "custom")
         Eq(New Rectangle(100, 50, 400, 0), w.CustomRectangle, "custom rectangle")
         Check(f.mnuCustom.Checked, "check mark")
+        ' on a category, wallpapers in its subcategories get the same rectangle
+        Dim inner As Wallpaper = CType(f.trvWallpaper.Nodes(0).Nodes(1), Wallpaper)
+        Dim subCategory As Category = CType(Run(f, "addCategory", "Sub"), Category)
+        inner.Remove()
+        subCategory.addWallpaper(inner)
+        f.trvWallpaper.SelectedNode = f.trvWallpaper.Nodes(0)
+        Dialogs.Expect(Sub(d)
+                           CType(d, DlgCustom).nudLeft.Value = 300
+                           CType(d, DlgCustom).nudTop.Value = 200
+                           CType(d, DlgCustom).nudWidth.Value = 320
+                           CType(d, DlgCustom).nudHeight.Value = 240
+                           Find(Of Button)(d, "OK").PerformClick()
+                       End Sub, Press("Yes"))
+        f.mnuCustom.PerformClick()
+        Eq(New Rectangle(300, 200, 320, 240), inner.CustomRectangle, "rectangle in the subcategory")
     End Sub
 
     <Test>
