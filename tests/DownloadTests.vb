@@ -42,6 +42,7 @@ Public Class DownloadTests
             Dialogs.Expect(Passes(Of DlgDownloadList)(), Sub(g)
                                        Dim d As DlgDownload = CType(g, DlgDownload)
                                        Eq("Cities,Night,Nature,Forest,Sea,Waves", Names(d), "the stand-in's categories")
+                                       Check(d.Visible AndAlso Not d.objInet.Visible, "the Inet control is not seen")
                                        SelectWallpaper(d, "Waves")
                                        Check(d.picPreview.Image IsNot Nothing, "preview downloaded")
                                        Dim sizes = d.pnlSizes.Controls.OfType(Of CheckBox)()

@@ -27,6 +27,11 @@ Namespace AxInetCtlsObjects
         Private mResponseCode As Integer
         Private mResponseInfo As String = ""
 
+        Public Sub New()
+            ' Like the real control, it is not seen while the program runs.
+            Visible = False
+        End Sub
+
         ''' <summary>Kept for the designer, unused.</summary>
         Public Property OcxState As AxHost.State
 
@@ -111,6 +116,11 @@ Namespace AxInetCtlsObjects
             Dim buffer(size - 1) As Byte
             Dim count As Integer = 0
             If mBody IsNot Nothing Then count = mBody.Read(buffer, 0, size)
+            ' At the end of the body the connection is let go; the headers stay readable.
+            If count = 0 AndAlso mBody IsNot Nothing Then
+                mBody.Close()
+                mBody = Nothing
+            End If
             ReDim Preserve buffer(count - 1)
             If type = InetCtlsObjects.DataTypeConstants.icString Then
                 Return System.Text.Encoding.GetEncoding(28591).GetString(buffer)
