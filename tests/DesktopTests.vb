@@ -97,6 +97,6 @@ Public Class DesktopTests
         f.mnuOpenFolder.PerformClick()
         WaitFor(Function() StandInLog().Contains("explorer: show " & w.Filename), "Explorer")
         f.mnuHelpHelp.PerformClick()
-        WaitFor(Function() StandInLog().Contains("help viewer: " & IO.Path.GetFullPath(Dir & "\BrireRix.chm")), "the help viewer")
+        WaitFor(Function() StandInLog().Contains("help viewer: " & IO.Path.GetFullPath(Dir & "\BrireRix.chm") & " (found)"), "the help viewer")
     End Sub
 End Class
