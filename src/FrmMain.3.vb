@@ -122,8 +122,10 @@ Partial Public Class FrmMain
 
         ' In systray mode the form starts minimized with no taskbar button.
         If startInSystray Then
-            Me.WindowState = FormWindowState.Minimized
+            ' ShowInTaskbar recreates the window; it comes first, as recreating a minimized one
+            ' waits for a map that never comes (Mono).
             Me.ShowInTaskbar = False
+            Me.WindowState = FormWindowState.Minimized
         End If
 
         ' load the initial list
@@ -406,6 +408,8 @@ Partial Public Class FrmMain
         End If
 
         trvWallpaper.Nodes.Clear()
+        ' Clear can leave the selection on a node of the old list (Mono).
+        trvWallpaper.SelectedNode = Nothing
 
         Dim c As Category
 
@@ -427,6 +431,8 @@ Partial Public Class FrmMain
         ' returns nothing if could not save ;) returns empty if selected list is empty
         cats = lm.OpenList(name)
         trvWallpaper.Nodes.Clear()
+        ' Clear can leave the selection on a node of the old list (Mono).
+        trvWallpaper.SelectedNode = Nothing
 
         Dim c As Category
 
@@ -577,10 +583,10 @@ Partial Public Class FrmMain
             If dontUnselect Then
                 dontUnselect = False
             Else
-                ' BeforeSelect reads this flag to cancel the selection change that follows.
-                unSelectRequested = True
-
+                ' No BeforeSelect follows here under Mono (see above), so the unselect finishes at
+                ' once: no flag is left set to cancel the next selection, and the preview follows.
                 trvWallpaper.SelectedNode = Nothing
+                RaiseEvent SelectedNodeChanged()
             End If
         Else
 

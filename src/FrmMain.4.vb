@@ -279,6 +279,8 @@ Partial Public Class FrmMain
         Next
 
         If removeListContainsItems Then
+            ' Unselected first, so the tree moves no selection onto the nodes that are gone.
+            trvWallpaper.SelectedNode = Nothing
             ' Remove the category
             ' Check if this is a root level category
             If c.Parent Is Nothing Then

@@ -399,8 +399,10 @@ Partial Public Class FrmMain
 #End Region
 
     ''' <summary>
-    ''' Application-wide key filter. It returns False on every path, so the keys still reach the
-    ''' focused control after a shortcut runs.
+    ''' Application-wide key filter. It returns False on every path but one, so the keys still reach
+    ''' the focused control after a shortcut runs. The one: the key-down of Ctrl+Up/Down with a
+    ''' selected node is kept from the tree, whose own handling would move the selection first (Mono),
+    ''' so the key-up moves the node that was selected.
     ''' </summary>
     Public Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean _
             Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
@@ -411,6 +413,8 @@ Partial Public Class FrmMain
         ' ActiveForm is Nothing while another application has focus, so shortcuts only fire while
         ' this window is in front.
         If ActiveForm Is Nothing OrElse Not ActiveForm Is Me Then Return False
+
+        If CBool(m.Msg = WM_KEYDOWN AndAlso ModifierKeys = Keys.Control AndAlso (m.WParam.ToInt32 = Keys.Up OrElse m.WParam.ToInt32 = Keys.Down) AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then Return True
 
         ' Acting on key-up means a held key triggers its shortcut once, not once per auto-repeat.
         If m.Msg = WM_KEYUP Then

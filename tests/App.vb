@@ -47,12 +47,20 @@ Public Module App
     End Function
 
     ''' <summary>
-    ''' InitApplication taken off Load and its steps done here, all but the registration check;
-    ''' then the form is shown. Tips at start are turned off unless asked for.
+    ''' InitApplication taken off Load and its steps done in its place, in Load, all but the
+    ''' registration check; then the form is shown. Tips at start are turned off unless asked for.
     ''' </summary>
     Public Function Start(Optional ByVal systray As Boolean = False, Optional ByVal atBoot As Boolean = False, Optional ByVal tips As Boolean = False) As FrmMain
         Dim f As FrmMain = BrireRix.My.MyProject.Forms.FrmMain
         GetType(Form).GetEvent("Load").RemoveEventHandler(f, [Delegate].CreateDelegate(GetType(EventHandler), f, GetType(FrmMain).GetMethod("InitApplication", ANY)))
+        AddHandler f.Load, Sub(sender, e) AfterTheCheck(f, systray, atBoot, tips)
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>What InitApplication does after the registration check.</summary>
+    Private Sub AfterTheCheck(ByVal f As FrmMain, ByVal systray As Boolean, ByVal atBoot As Boolean, ByVal tips As Boolean)
         IO.Directory.CreateDirectory(WALLPAPER_DIRECTORY)
         IO.Directory.CreateDirectory(LISTS_DIRECTORY)
         Check(CBool(Run(f, "ProcessTempFiles")), "ProcessTempFiles")
@@ -71,8 +79,8 @@ Public Module App
         f.ntfRandomizer.Text = f.Text
         SetField(f, "lm", ListManager.getInstance)
         If systray Then
-            f.WindowState = FormWindowState.Minimized
             f.ShowInTaskbar = False
+            f.WindowState = FormWindowState.Minimized
         End If
         Run(f, "setPreviewSizeMode")
         Check(CBool(Run(f, "LoadInitialList")), "LoadInitialList")
@@ -84,10 +92,7 @@ Public Module App
         f.grpWallpapers.AllowDrop = True
         Application.AddMessageFilter(f)
         If atBoot AndAlso Not s.PauseRandomizing AndAlso s.RandomizeType = Settings.enumRandomize.AtStartup Then Run(f, "randomizeNow")
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
+    End Sub
 
     ''' <summary>Calls a member by name, private ones too; overloads are told apart by their count of arguments.</summary>
     Public Function Run(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
@@ -117,6 +122,32 @@ Public Module App
         End Using
         Return path
     End Function
+
+    ''' <summary>Runs xdotool: real key presses and clicks through the X server, so ModifierKeys is real too.</summary>
+    Public Sub Xdotool(ByVal args As String)
+        Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False}).WaitForExit()
+    End Sub
+
+    ''' <summary>Presses key in the active form while the modifiers ("ctrl+alt", or "") are held, until done.</summary>
+    Public Sub Keys(ByVal f As Form, ByVal modifiers As String, ByVal key As String, ByVal done As Func(Of Boolean), ByVal what As String)
+        f.Activate()
+        WaitFor(Function() Form.ActiveForm Is f, "the window active")
+        If modifiers <> "" Then Xdotool("keydown " & modifiers)
+        Dim until As DateTime = DateTime.Now.AddMilliseconds(300)
+        WaitFor(Function() DateTime.Now > until, "the modifiers")
+        Xdotool("key " & key)
+        Try
+            WaitFor(done, what)
+        Finally
+            If modifiers <> "" Then Xdotool("keyup " & modifiers)
+        End Try
+    End Sub
+
+    ''' <summary>A real click on the middle of a node's text.</summary>
+    Public Sub ClickNode(ByVal n As TreeNode)
+        Dim p As Point = n.TreeView.PointToScreen(New Point(n.Bounds.X + n.Bounds.Width \ 2, n.Bounds.Y + n.Bounds.Height \ 2))
+        Xdotool(String.Format("mousemove {0} {1} click 1", p.X, p.Y))
+    End Sub
 
     ''' <summary>The tree node with this text, searched depth first.</summary>
     Public Function Node(ByVal f As FrmMain, ByVal text As String) As TreeNode

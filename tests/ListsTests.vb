@@ -34,4 +34,20 @@ Public Class ListsTests
         Check(lm.ListNames.Contains("Copy2") AndAlso Not lm.ListNames.Contains("Holiday"), "only Holiday deleted")
         Check(Not IO.File.Exists(LISTS_DIRECTORY & "\Holiday"), "its file gone")
     End Sub
+
+    <Test>
+    Public Sub AfterOpeningAListF5AddsToTheListShown()
+        IO.Directory.CreateDirectory(Dir & "\in")
+        Dim a As String = MakePicture(Dir & "\in\a.jpg", Color.Red)
+        Dim f As FrmMain = Start()
+        Check(ListManager.getInstance.CloneList("Default", "Copy"), "clone")
+        f.trvWallpaper.SelectedNode = f.trvWallpaper.Nodes(0).Nodes(1)
+        Dialogs.Expect(SelectAnd("Copy", "Open"))
+        f.mnuMyLists.PerformClick()
+        Check(f.trvWallpaper.SelectedNode Is Nothing OrElse AllNodes(f.trvWallpaper.Nodes).Contains(f.trvWallpaper.SelectedNode), "nothing of the old list selected")
+        Check(f.picPreview.Image Is Nothing, "no preview of the old list")
+        f.trvWallpaper.Focus()
+        Dialogs.Expect(Choose(a))
+        Keys(f, "", "F5", Function() AllNodes(f.trvWallpaper.Nodes).Any(Function(n) n.Text = "a.jpg"), "a.jpg in the list shown")
+    End Sub
 End Class

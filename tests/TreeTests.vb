@@ -53,4 +53,25 @@ Public Class TreeTests
         f.btnRemoveFile.PerformClick()
         Eq(1, f.trvWallpaper.Nodes.Count, "category removed")
     End Sub
+
+    <Test>
+    Public Sub CtrlArrowsMoveTheSelectedItemAndAClickOnItUnselects()
+        Dim f As FrmMain = Start()
+        Dim examples As TreeNode = Node(f, "Example Wallpapers")
+        examples.Expand()
+        Dim example4 As TreeNode = examples.Nodes(3)
+        f.trvWallpaper.SelectedNode = example4
+        f.trvWallpaper.Focus()
+        Keys(f, "ctrl", "Down", Function() examples.Nodes.IndexOf(example4) = 4, "example4 moved down")
+        Eq("example5.jpg", examples.Nodes(3).Text, "example5 moved up")
+        Keys(f, "ctrl", "Up", Function() examples.Nodes.IndexOf(example4) = 3, "example4 moved up")
+        ' a click on the selected node unselects it; the next click on another node selects that one
+        f.trvWallpaper.SelectedNode = example4
+        Check(f.picPreview.Image IsNot Nothing, "preview")
+        ClickNode(example4)
+        WaitFor(Function() f.trvWallpaper.SelectedNode Is Nothing, "unselected")
+        WaitFor(Function() f.picPreview.Image Is Nothing AndAlso f.lblFileInfo.Text = "", "preview and file info cleared")
+        ClickNode(examples.Nodes(0))
+        WaitFor(Function() f.trvWallpaper.SelectedNode Is examples.Nodes(0), "the next click selects")
+    End Sub
 End Class

@@ -97,22 +97,6 @@ Public Class WindowTests
         Eq(w.Filename, Clipboard.GetText(), "clipboard")
     End Sub
 
-    ''' <summary>Real key presses through the X server (xdotool), so ModifierKeys is real too.</summary>
-    Private Sub Keys(ByVal f As FrmMain, ByVal key As String, ByVal done As Func(Of Boolean), ByVal what As String)
-        Dim xdotool = Sub(args As String) Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False}).WaitForExit()
-        f.Activate()
-        WaitFor(Function() Form.ActiveForm Is f, "the window active")
-        xdotool("keydown ctrl+alt")
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(300)
-        WaitFor(Function() DateTime.Now > until, "the modifiers")
-        xdotool("key " & key)
-        Try
-            WaitFor(done, what)
-        Finally
-            xdotool("keyup ctrl+alt")
-        End Try
-    End Sub
-
     <Test>
     Public Sub CtrlAltWTogglesWarningsAndCtrlAltNResetsTheSize()
         Dim f As FrmMain = Start()
@@ -120,9 +104,9 @@ Public Class WindowTests
         Dialogs.Expect(Says("tile a very small image", "No"))
         Check(GetScreenBitmap(tiny, Wallpaper.enumWallpaperPosition.Tile, Rectangle.Empty, Color.Black) Is Nothing, "tiling a tiny picture refused after the warning")
         Dialogs.Expect(Says("Warnings are now OFF"))
-        Keys(f, "w", Function() Not Settings.getInstance.ShowWarnings, "warnings off")
+        Keys(f, "ctrl+alt", "w", Function() Not Settings.getInstance.ShowWarnings, "warnings off")
         Check(GetScreenBitmap(tiny, Wallpaper.enumWallpaperPosition.Tile, Rectangle.Empty, Color.Black) IsNot Nothing, "tiled without a warning")
         f.Size = New Size(500, 400)
-        Keys(f, "n", Function() f.Width = 737 AndAlso f.Height = 574, "737 x 574")
+        Keys(f, "ctrl+alt", "n", Function() f.Width = 737 AndAlso f.Height = 574, "737 x 574")
     End Sub
 End Class
