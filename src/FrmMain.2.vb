@@ -62,9 +62,6 @@ Partial Public Class FrmMain
     'one deselect after this treeview property changes has to happen
     Private dontUnselect As Boolean = False
 
-    'oneshot
-    Private unSelectRequested As Boolean = False
-
     'until what form state was active before the form was minimised to systray
     Private windowStateBeforeSystray As FormWindowState = FormWindowState.Normal
 

@@ -584,7 +584,7 @@ Partial Public Class FrmMain
                 dontUnselect = False
             Else
                 ' No BeforeSelect follows here under Mono (see above), so the unselect finishes at
-                ' once: no flag is left set to cancel the next selection, and the preview follows.
+                ' once and the preview follows.
                 trvWallpaper.SelectedNode = Nothing
                 RaiseEvent SelectedNodeChanged()
             End If
@@ -603,24 +603,6 @@ Partial Public Class FrmMain
         If dontUnselect Then
             dontUnselect = False
             Exit Sub
-        End If
-    End Sub
-
-    Private Sub trvWallpaper_BeforeSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles trvWallpaper.BeforeSelect
-        ' this selection scheme is called BEFORE the user had entered a new
-        ' item as selected! e.cancel is set to true here
-        ' to prevent any selection from happening
-
-        ' what happens here is when the user intentionally deletes the selection
-        ' as by clicking the element while it is selected,
-        ' some event is triggered here which notifies the intention to unselect that element
-        ' so we should cancel the selection on the provided condition
-
-        If unSelectRequested Then
-            e.Cancel = True
-            ' The flag is cleared so that only one selection is cancelled per request.
-            unSelectRequested = False
-            RaiseEvent SelectedNodeChanged()
         End If
     End Sub
 

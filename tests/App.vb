@@ -143,9 +143,14 @@ Public Module App
         End Try
     End Sub
 
+    ''' <summary>The middle of a node's text, in screen coordinates.</summary>
+    Public Function ScreenPoint(ByVal n As TreeNode) As Point
+        Return n.TreeView.PointToScreen(New Point(n.Bounds.X + n.Bounds.Width \ 2, n.Bounds.Y + n.Bounds.Height \ 2))
+    End Function
+
     ''' <summary>A real click on the middle of a node's text.</summary>
     Public Sub ClickNode(ByVal n As TreeNode)
-        Dim p As Point = n.TreeView.PointToScreen(New Point(n.Bounds.X + n.Bounds.Width \ 2, n.Bounds.Y + n.Bounds.Height \ 2))
+        Dim p As Point = ScreenPoint(n)
         Xdotool(String.Format("mousemove {0} {1} click 1", p.X, p.Y))
     End Sub
 

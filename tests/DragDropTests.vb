@@ -4,8 +4,7 @@ Public Class DragDropTests
     ''' <summary>A drop of this data on the node, in screen coordinates as Windows gives them.</summary>
     Private Sub Drop(ByVal f As FrmMain, ByVal data As DataObject, ByVal target As TreeNode)
         Application.DoEvents()
-        Dim b As Rectangle = target.Bounds
-        Dim p As Point = f.trvWallpaper.PointToScreen(New Point(b.X + b.Width \ 2, b.Y + b.Height \ 2))
+        Dim p As Point = ScreenPoint(target)
         Run(f, "trvWallpaper_DragDrop", f.trvWallpaper, New DragEventArgs(data, 0, p.X, p.Y, DragDropEffects.All, DragDropEffects.Move))
     End Sub
 
