@@ -13,9 +13,9 @@ Public Class DlgDownload
 
 
         Dim sListPath As String = DLIST_FOLDER & "\" & DLIST_FILENAME
-        Dim sIn As New IO.FileStream(sListPath, IO.FileMode.Open, IO.FileAccess.Read)
-
-        LoadList(sIn)
+        Using sIn As New IO.FileStream(sListPath, IO.FileMode.Open, IO.FileAccess.Read)
+            LoadList(sIn)
+        End Using
         CheckBestFiles()
     End Sub
 
@@ -43,6 +43,7 @@ Public Class DlgDownload
     Private Sub LoadList(ByVal sIn As IO.Stream)
 
         Dim deserialise As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        deserialise.Binder = New DownloadListBinder
 
         Dim dcats As DownloadCategories = deserialise.Deserialize(sIn)
         sIn.Close()
@@ -274,6 +275,7 @@ Public Class DlgDownload
 
         Dim frmD As New DlgDownloadProgress(checkedFiles, SID)
         frmD.ShowDialog(Me)
+        frmD.Dispose()
 
     End Sub
 

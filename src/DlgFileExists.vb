@@ -114,13 +114,15 @@ Public Class DlgFileExists
             Dim fam As FontFamily = Me.lblErrorMessage.Font.FontFamily
             Dim fs As FontStyle = Me.lblErrorMessage.Font.Style
 
-            Dim grootte As TextSizes = GetFontSize(tekst, pic.Width - 2, pic.Width - 2, fam, fs, g)
+            Dim grootte As TextSizes = GetFontSize(tekst, pic.Width - 2, pic.Height - 2, fam, fs, g)
             Dim font As New Font(fam, grootte.fontSize, fs)
 
             Dim x As Single = (b.Width - grootte.textWidth) / 2
             Dim y As Single = (b.Height - grootte.textHeight) / 2
             g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
             g.DrawString(tekst, font, System.Drawing.Brushes.Black, x, y)
+            font.Dispose()
+            g.Dispose()
 
             pic.Image = b
 
@@ -146,7 +148,9 @@ Public Class DlgFileExists
         Dim b As Boolean = True
         Do While b
             fontsize = fontsize - 1
-            textSize = g.MeasureString(tekst, New Font(family, fontsize, fstyle))
+            Using f As New Font(family, fontsize, fstyle)
+                textSize = g.MeasureString(tekst, f)
+            End Using
             If textSize.Width <= availableWidth AndAlso textSize.Height <= availableHeight Then
                 b = False
             End If

@@ -43,6 +43,7 @@ Public Class DlgLists
                 RefreshList(dlg.FileName)
             End If
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
@@ -89,6 +90,7 @@ Public Class DlgLists
                 RefreshList(dlg.FileName)
             End If
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btnRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRename.Click
@@ -106,6 +108,7 @@ Public Class DlgLists
                 RefreshList(dlg.FileName)
             End If
         End If
+        dlg.Dispose()
 
     End Sub
 

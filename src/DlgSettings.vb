@@ -272,11 +272,11 @@ Public Class DlgSettings
         ' default. Numbers outside the range are clamped, and the second check reads the already
         ' clamped text.
         If IsNumeric(dud.Text) Then
-            If CInt(dud.Text) < minValue Then
+            If CDbl(dud.Text) < minValue Then
                 dud.Text = CStr(minValue)
                 Beep()
             End If
-            If CInt(dud.Text) > maxValue Then
+            If CDbl(dud.Text) > maxValue Then
                 dud.Text = CStr(maxValue)
                 Beep()
             End If
@@ -309,6 +309,7 @@ Public Class DlgSettings
         ' resize
         Dim calendarWidth As Integer = Math.Ceiling(img.Width / 100 * CInt(dudCalendarZoom.SelectedItem))
         Dim calendarHeight As Integer = Math.Ceiling(img.Height / 100 * CInt(dudCalendarZoom.SelectedItem))
+        img.Dispose()
 
         ' Horizontal position is in thousandths of the space the calendar leaves free, so 0 is the
         ' left edge and 1000 is flush right. For example, a 1920-wide screen and a 200-wide
@@ -321,8 +322,11 @@ Public Class DlgSettings
         Dim calendarPosition As New Rectangle(calendarLeft, calendarTop, calendarWidth, calendarHeight)
 
         ' Only the calendar's area is drawn, as a black rectangle on an otherwise empty bitmap.
-        g.FillRectangle(New SolidBrush(Color.Black), calendarPosition)
+        g.FillRectangle(Brushes.Black, calendarPosition)
+        g.Dispose()
 
+        ' The previous preview is a full-screen bitmap of its own.
+        If picCalendar.Image IsNot Nothing Then picCalendar.Image.Dispose()
         picCalendar.Image = bmp
     End Sub
 

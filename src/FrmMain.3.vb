@@ -191,8 +191,8 @@ Partial Public Class FrmMain
         If s.IsOpenedFile Then
             ' open based on settings
             OpenList(s.LastFileName)
-            ' This path reports success without any check on the opened list.
-            Return True
+            ' Fails as NewList does when the list manager gives no categories.
+            Return cats IsNot Nothing
         Else
             ' create new
             Dim blNeedsDefaultCategory As Boolean = False
@@ -430,6 +430,8 @@ Partial Public Class FrmMain
         ' openlist checks if already opened, returns it if so
         ' returns nothing if could not save ;) returns empty if selected list is empty
         cats = lm.OpenList(name)
+        ' If the list manager gives no categories, the tree is left as it was.
+        If cats Is Nothing Then Return
         trvWallpaper.Nodes.Clear()
         ' Clear can leave the selection on a node of the old list (Mono).
         trvWallpaper.SelectedNode = Nothing

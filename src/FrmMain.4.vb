@@ -514,6 +514,7 @@ Partial Public Class FrmMain
         If dc.DialogResult = Windows.Forms.DialogResult.OK Then
             Me.setCurrentItemWallpaperPosition(enumWallpaperPosition.Custom, dc.ResultRectangle.X, dc.ResultRectangle.Y, dc.ResultRectangle.Width, dc.ResultRectangle.Height)
         End If
+        dc.Dispose()
 
     End Sub
 #End Region
@@ -572,7 +573,7 @@ Partial Public Class FrmMain
         If trvWallpaper.SelectedNode Is Nothing Then Exit Sub
         If trvWallpaper.SelectedNode.GetType IsNot GetType(Wallpaper) Then Exit Sub
         Dim file As String = DirectCast(trvWallpaper.SelectedNode, Wallpaper).Filename
-        Shell("explorer , """ & file & """, /select", AppWinStyle.NormalFocus, False)
+        Shell("explorer /select,""" & file & """", AppWinStyle.NormalFocus, False)
     End Sub
 
     Private Sub ctmCenter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctmCenter.Click

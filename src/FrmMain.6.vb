@@ -241,8 +241,10 @@ Partial Public Class FrmMain
                 If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     Dim f As String = WALLPAPER_DIRECTORY & "\" & dlg.FileName
                     img.Save(Path.GetFullPath(f), System.Drawing.Imaging.ImageFormat.Bmp)
+                    img.Dispose()
                     AddFiles(New String() {f}, fncat, False)
                 End If
+                dlg.Dispose()
             Else
                 Beep()
             End If
@@ -279,12 +281,16 @@ Partial Public Class FrmMain
             Try
                 bm = Image.FromFile(Path.GetFullPath(w.Filename))
                 If s.DrawCalendar Then
+                    ' The loaded file is let go once the screen bitmap is drawn from it.
+                    Dim loaded As Bitmap = bm
                     'alter the bitmap as described by the file information
-                    bm = GetScreenBitmap(bm, w.Position, w.CustomRectangle, w.CustomBackColor)
+                    bm = GetScreenBitmap(loaded, w.Position, w.CustomRectangle, w.CustomBackColor)
+                    loaded.Dispose()
                     System.GC.Collect() 'Bug in GDI+ ? : Collecting unused objects is necessary, because GDI+ thinks they are always used. This is not the most optimal solution, but I'm not aware of any other.
                     System.GC.WaitForPendingFinalizers()
                 End If
                 bm.Save(Path.GetFullPath(CURRENT_WALLPAPER_PATH), System.Drawing.Imaging.ImageFormat.Bmp)
+                bm.Dispose()
             Catch ex As Exception
                 MessageBox.Show("Could not set wallpaper." & vbNewLine & _
                                 "Error loading image: """ & w.Filename & """", PROGRAMNAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

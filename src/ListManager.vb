@@ -39,7 +39,7 @@ Public Class ListManager
         s = Settings.getInstance
         en = EventNotifier.getInstance
         For Each filename As String In Directory.GetFiles(LISTS_DIRECTORY)
-            If filename.IndexOf("~"c) = -1 Then
+            If Path.GetFileName(filename).IndexOf("~"c) = -1 Then
                 Me.mLists.Add(Path.GetFileName(filename), OpenFile(filename))
             End If
         Next
@@ -48,9 +48,9 @@ Public Class ListManager
     Private Function OpenFile(ByVal path As String) As Categories
 
         Dim bf As New BinaryFormatter
-        Dim fs As New FileStream(path, FileMode.Open)
-        OpenFile = CType(bf.Deserialize(fs), Categories)
-        fs.Close()
+        Using fs As New FileStream(path, FileMode.Open)
+            OpenFile = CType(bf.Deserialize(fs), Categories)
+        End Using
 
     End Function
 
@@ -102,9 +102,10 @@ Public Class ListManager
 
     ''' <summary>
     ''' Written to disk before it is registered, so a failed save returns Nothing and adds nothing.
-    ''' A name already loaded makes mLists.Add throw after the file was written.
+    ''' A name already loaded returns Nothing before its file is touched.
     ''' </summary>
     Public Function NewList(ByVal name As String, Optional ByVal setAsCurrent As Boolean = True) As Categories
+        If mLists.ContainsKey(name) Then Return Nothing
         Dim c As New Categories
         If SaveFile(c, LISTS_DIRECTORY & "\" & name) = False Then
             Return Nothing

@@ -253,6 +253,8 @@ Module ModShared
                 fs.Close()
                 b = True
             Catch ex As Exception
+                ' The temp file is let go, so a retry can open it again.
+                If fs IsNot Nothing Then fs.Close()
                 Dim res As System.Windows.Forms.DialogResult = MessageBox.Show("Failed to access file """ & strTempPath & """" & vbCrLf & _
                                                "Make sure the file is not opened by another application and click retry.", _
                                                PROGRAMNAME, MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning, _
@@ -496,9 +498,9 @@ Module ModShared
         Dim MD5cryptor As New MD5CryptoServiceProvider
         Dim result As Byte()
         Dim i As Integer
-        Dim fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
-        result = MD5cryptor.ComputeHash(fs)
-        fs.Close()
+        Using fs As New FileStream(filename, FileMode.Open, FileAccess.Read)
+            result = MD5cryptor.ComputeHash(fs)
+        End Using
         Dim sb As New StringBuilder
         For i = 0 To result.Length - 1
             sb.Append(result(i).ToString("x2"))
@@ -528,10 +530,10 @@ Module ModShared
                     Directory.Delete(MY_TEMP_FOLDER, True)
                 End If
                 Directory.CreateDirectory(MY_TEMP_FOLDER)
-                Dim fstream As FileStream = File.Open(TEMP_FILE_LOCATION, FileMode.OpenOrCreate, FileAccess.Write, FileShare.None)
-                fstream.Write(allData, 0, allData.Length)
-                fstream.Flush()
-                fstream.Close()
+                Using fstream As FileStream = File.Open(TEMP_FILE_LOCATION, FileMode.OpenOrCreate, FileAccess.Write, FileShare.None)
+                    fstream.Write(allData, 0, allData.Length)
+                    fstream.Flush()
+                End Using
                 Return TryMoveFile(TEMP_FILE_LOCATION, dest, overwrite)
             Catch ex As Exception
                 Dim res As System.Windows.Forms.DialogResult = MessageBox.Show("Failed to access file " & vbCrLf & _
@@ -595,6 +597,7 @@ Module ModShared
         Dim top As Integer = CInt(Math.Round((screenHeight - img.Height) / 2, 0))
         Dim destRect As New Rectangle(left, top, img.Width, img.Height)
         g.DrawImage(img, destRect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttr)
+        g.Dispose()
         Return resultBmp
     End Function
     Public Function GetThumbnailImageAbortFunction() As Boolean
@@ -615,6 +618,7 @@ Module ModShared
         imgAttr.SetWrapMode(WrapMode.Tile)
         g.Clear(backColor)
         g.DrawImage(img, destRect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttr)
+        g.Dispose()
         Return resultBmp
     End Function
     ''' <summary>Private helper sub for GetScireenBitmap</summary>
@@ -650,6 +654,7 @@ Module ModShared
             x = 0
             y += img.Height
         Loop While y <= resultBmp.Height
+        g.Dispose()
         Return resultBmp
     End Function
     ''' <summary>Private helper sub for GetScireenBitmap</summary>
@@ -683,6 +688,7 @@ Module ModShared
         Dim imgAttr As New ImageAttributes
         imgAttr.SetWrapMode(WrapMode.Tile)
         g.DrawImage(img, destRect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttr)
+        g.Dispose()
         Return resultBmp
     End Function
     ''' <summary>Private helper sub for GetScireenBitmap</summary>
@@ -707,6 +713,7 @@ Module ModShared
         Dim imgAttr As New ImageAttributes
         imgAttr.SetWrapMode(WrapMode.Tile)
         g.DrawImage(img, destRect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgAttr)
+        g.Dispose()
         Return resultBmp
     End Function
     Private Sub AddCalendarImageIfSet(ByVal img As Image)
@@ -724,6 +731,7 @@ Module ModShared
         Dim destRect As New Rectangle(calPosX, calPosY, calZoomWidth, calZoomHeight)
         Dim g As Graphics = Graphics.FromImage(img)
         g.DrawImage(newCalImg, destRect, 0, 0, newCalImg.Width, newCalImg.Height, GraphicsUnit.Pixel, imgAttr)
+        g.Dispose()
         newCalImg.Dispose()
         GC.Collect()
         GC.WaitForPendingFinalizers()

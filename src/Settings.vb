@@ -16,9 +16,9 @@ Public Class Settings
             If mInstance Is Nothing Then
                 If System.IO.File.Exists(CFG_PATH) Then
                     Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                    Dim stream_ As New System.IO.FileStream(CFG_PATH, System.IO.FileMode.Open)
-                    mInstance = CType(formatter.Deserialize(stream_), Settings)
-                    stream_.Close()
+                    Using stream_ As New System.IO.FileStream(CFG_PATH, System.IO.FileMode.Open)
+                        mInstance = CType(formatter.Deserialize(stream_), Settings)
+                    End Using
                 Else
                     mInstance = New Settings
                 End If

@@ -593,3 +593,20 @@ Public Class DownloadFile
     End Class
 
 End Class
+
+''' <summary>
+''' Lets the download list build only the types a download list is made of (Image is the declared
+''' type of a wallpaper's empty picture field); any other type stops the load.
+''' </summary>
+Friend Class DownloadListBinder
+    Inherits SerializationBinder
+
+    Private Shared ReadOnly allowed As System.Type() = {GetType(DownloadCategories), GetType(ArrayList), GetType(DownloadCategory), GetType(DownloadWallpaper), GetType(DownloadWallpaper.DownloadWallpaperInfo), GetType(Wallpaper.enumWallpaperPosition), GetType(Hashtable), GetType(DownloadFile), GetType(Image)}
+
+    Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As System.Type
+        For Each t As System.Type In allowed
+            If t.FullName.Equals(typeName) Then Return t
+        Next
+        Throw New SerializationException("The download list holds a type it may not: " & typeName)
+    End Function
+End Class

@@ -54,6 +54,18 @@ Public Class DownloadTests
             Check(Dialogs.Log(0).StartsWith("Downloading Wallpaper List"), "the list fetched first")
             Check(IO.File.Exists(DLIST_FOLDER & "\" & DLIST_FILENAME), "list saved")
         End Using
+        ' a list that holds any other type is refused, not built
+        Dim cats As New DownloadCategories
+        cats.Add(New DownloadCategory("Cities") With {.Tag = New Uri(ORDER_NOW_URL)})
+        Dim ms As New IO.MemoryStream
+        Dim bf As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+        bf.Serialize(ms, cats)
+        ms.Position = 0
+        Try
+            Run(New DlgDownload(New List(Of String)), "LoadList", ms)
+            Throw New Exception("a list holding a Uri was loaded")
+        Catch ex As Runtime.Serialization.SerializationException
+        End Try
     End Sub
 
     <Test>

@@ -21,6 +21,10 @@ Public Class ListsTests
         Dialogs.Expect(Press("New"), Enter(""), Says("Please enter"), Enter("my~list"), Says("""~"""), Enter("Default"), Says("already taken"), Enter("Holiday"), Press("Cancel"))
         f.mnuMyLists.PerformClick()
         Check(lm.ListNames.Contains("Holiday") AndAlso IO.File.Exists(LISTS_DIRECTORY & "\Holiday"), "new list")
+        ' a name already loaded gives no list and leaves that list's file as it was
+        Dim saved As Byte() = IO.File.ReadAllBytes(LISTS_DIRECTORY & "\Default")
+        Check(lm.NewList("Default", False) Is Nothing, "no second Default")
+        Check(saved.SequenceEqual(IO.File.ReadAllBytes(LISTS_DIRECTORY & "\Default")), "Default's file kept")
         ' clone the default list, rename the clone, open it
         Dialogs.Expect(SelectAnd("Default", "Clone"), Enter("Copy"), SelectAnd("Copy", "Rename"), Enter("Copy2"), SelectAnd("Copy2", "Open"))
         f.mnuMyLists.PerformClick()

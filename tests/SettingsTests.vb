@@ -11,6 +11,7 @@ Public Class SettingsTests
         Dim f As FrmMain = Start()
         Dialogs.Expect(Sub(d)
                            Dim g As DlgSettings = CType(d, DlgSettings)
+                           Dim shown As Image = g.picCalendar.Image
                            g.radioRandomizeDont.Checked = True
                            g.dudTime.Text = "90"
                            g.cboTime.SelectedIndex = 1
@@ -18,6 +19,11 @@ Public Class SettingsTests
                            g.dudCalendarVertical.Text = "600"
                            g.dudCalendarZoom.Text = "150"
                            Check(g.picCalendar.Image IsNot Nothing, "calendar preview drawn")
+                           Try
+                               Dim w As Integer = shown.Width
+                               Throw New Exception("the previous calendar preview is not disposed")
+                           Catch ex As ArgumentException
+                           End Try
                            g.chkPauseRandomizing.Checked = True
                            g.cmbOptionsPosition.SelectedItem = Wallpaper.enumWallpaperPosition.Tile
                            g.radioUnchecked.Checked = True
