@@ -1,154 +1,137 @@
-#Region "Custom Collections"
-''' <summary>
-''' Collection of Category Objects
-''' </summary>
-<Serializable()> _
-Public Class Categories
-    Inherits System.Collections.CollectionBase
-    Default Public Property Item(ByVal Index As Integer) As Category
-        Get
-            Return CType(List(Index), Category)
-        End Get
-        Set(ByVal Value As Category)
-            List(Index) = Value
-        End Set
-    End Property
-    Public Function Add(ByVal Item As Category) As Integer
-        Return List.Add(Item)
-    End Function
-    Public Sub Remove(ByVal Item As Category)
-        List.Remove(Item)
-    End Sub
-    Public Function Contains(ByVal Item As Category) As Boolean
-        Return List.Contains(Item)
-    End Function
-    Public Function IndexOf(ByVal value As Category) As Integer
-        Return MyBase.List.IndexOf(value)
-    End Function
-    Public Sub SortByName(ByVal s_asc As Boolean)
-        ' Sorts InnerList directly, so CollectionBase change hooks do not run; equal names may
-        ' swap places.
-        Me.InnerList.Sort(New CategoryComparerName(s_asc))
-    End Sub
-    Public Class CategoryComparerName
-        Implements IComparer
-        Dim mAsc As Boolean
-        Public Sub New(ByVal asc As Boolean)
-            mAsc = asc
-        End Sub
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports EternalDynamic
+Imports System.Threading
+Imports System.Web.HttpUtility
 
-        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-            If mAsc Then
-                Return CType(x, Category).Text.CompareTo(CType(y, Category).Text)
-            Else
-                Return CType(y, Category).Text.CompareTo(CType(x, Category).Text)
-            End If
-        End Function
-    End Class
-End Class
-
-<Serializable()> _
-Public Class Category
-    Inherits TreeNode 'basically the name of the category :)
-    Implements System.Runtime.Serialization.ISerializable
-    ''' <summary>
-    ''' Builds a new collection on each call from direct children of exact type Wallpaper;
-    ''' adding to it does not change the tree.
-    ''' </summary>
-    Public ReadOnly Property Wallpapers() As Wallpapers
-        Get
-            Dim tmp As New Wallpapers
-
-            For Each n As TreeNode In Nodes
-                If n.GetType Is GetType(Wallpaper) Then
-                    tmp.Add(n)
-                End If
-            Next
-            Return tmp
-        End Get
-    End Property
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+    Implements IMessageFilter
 
     ''' <summary>
-    ''' Shadows, not Overrides: setting Text through a TreeNode reference skips the rename
-    ''' event.
+    ''' This is the SystemParametersInfo action that sets the desktop wallpaper. lpvParam carries
+    ''' the image path and uParam is unused, so it is 0.
     ''' </summary>
-    Public Shadows Property Text() As String
-        Set(ByVal value As String)
-            ' The event fires only on a real change, so reassigning the same name stays
-            ' silent.
-            If Not MyBase.Text.Equals(value) Then
-                MyBase.Text = value
-                EventNotifier.getInstance.RaiseEventCategoryNameChanged(Me)
-
-            End If
-        End Set
-        Get
-            Return MyBase.Text
-        End Get
-    End Property
-
+    Private Const SPI_SETDESKWALLPAPER As Int32 = &H14
     ''' <summary>
-    ''' Writes what the deserialization constructor reads (Mono's TreeNode writes other names).
+    ''' This flag writes the new wallpaper to the user profile, so it is kept after logoff.
     ''' </summary>
-    Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
-        SerializeTreeNode(Me, info)
-    End Sub
-
-    Public Sub addChildCategory(ByVal cat As Category)
-        Nodes.Add(cat)
-    End Sub
-
-    Public Sub addWallpaper(ByVal wp As Wallpaper)
-        Nodes.Add(wp)
-    End Sub
-
-    Public Sub New(ByVal name As String)
-        MyBase.New(name)
-    End Sub
-
+    Private Const SPIF_UPDATEINIFILE As Int32 = &H1
     ''' <summary>
-    ''' Deserialization constructor: reads "Text", "IsChecked", "ChildCount" and "children0" up
-    ''' to "children(ChildCount-1)", and re-adds each child in saved order.
+    ''' This flag broadcasts the setting change, so the desktop redraws straight away. Passed
+    ''' together with SPIF_UPDATEINIFILE, fuWinIni is 3.
     ''' </summary>
-    Public Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
-        Me.New(info.GetString("Text"))
-        Me.Checked = info.GetBoolean("IsChecked")
-
-        If info.GetInt32("ChildCount") > 0 Then
-            For i As Integer = 0 To info.GetInt32("ChildCount") - 1
-                Dim tn As TreeNode = CType(info.GetValue("children" & i, GetType(TreeNode)), TreeNode)
-
-                Dim tn_tag As Object = tn.Tag
-                ' A child's type is decided by its Tag: a Wallpaper.WallpaperInfo Tag means
-                ' Wallpaper, anything else is cast to Category and throws InvalidCastException
-                ' if it is not one.
-                If Not tn_tag Is Nothing AndAlso tn_tag.GetType Is GetType(Wallpaper.WallpaperInfo) Then
-                    Dim tmp As Wallpaper = CType(tn, Wallpaper)
-                    Me.Nodes.Add(tmp)
-                Else
-                    Dim tmp As Category = CType(tn, Category)
-                    Me.Nodes.Add(tmp)
-                End If
-            Next
-        End If
-
-    End Sub
-
+    Private Const SPIF_SENDWININICHANGE As Int32 = &H2
     ''' <summary>
-    ''' Walks every ancestor, so this is true for any descendant, and false for the node itself.
+    ''' The "A" entry point takes the path as an ANSI string. The call returns nonzero on success
+    ''' and zero on failure.
     ''' </summary>
-    Public Function IsChildOf(ByVal node As TreeNode) As Boolean
-        If node Is Nothing Then Return False
+    Private Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Int32, ByVal uParam As Int32, ByVal lpvParam As String, ByVal fuWinIni As Int32) As Int32
 
-        Dim tn As TreeNode = Me
-        Do
-            tn = tn.Parent
-            If tn Is node Then
-                Return True
-            End If
-        Loop Until tn Is Nothing
+    'wallpapers list dirty state (may have been item(s) changed, no save has occured for wallpapers)
 
-        Return False
-    End Function
-End Class
+    'wallpapers list has content (1 or more items)
+
+    'selected wallpaper changed
+
+    'used during dragging
+    Private Declare Function ScreenToClient Lib "user32" (ByVal hwnd As Integer, ByRef lpPoint As POINTAPI) As Integer
+    Private currentImagePixelFormat As System.Drawing.Imaging.PixelFormat
+    Private currentImageSize As Size
+
+    Private WithEvents en As EventNotifier = EventNotifier.getInstance
+
+#Region "Local Variables"
+
+    Private s As Settings = Nothing
+
+    'holds the entire data structure for the wallpaper lists
+    Private lm As ListManager
+    ''' <summary>
+    ''' This starts False, so a fresh form reports nothing unsaved until an edit marks the list
+    ''' dirty.
+    ''' </summary>
+    Private dirty As Boolean = False
+
+    'the last wallpaper that was set
+    Private lastWallpaper As Wallpaper = Nothing
+
+    Private cats As Categories
+    Private randomizeList As Wallpapers
+
+    'one deselect after this treeview property changes has to happen
+    Private dontUnselect As Boolean = False
+
+    'until what form state was active before the form was minimised to systray
+    Private windowStateBeforeSystray As FormWindowState = FormWindowState.Normal
+
+    'at what time was the list saved last?
+    Private lastSaveTime As Integer
+
+    'are we in application startup process ? 
+    Private atBootTime As Boolean = False
+
+    'should we start in system tray ?
+    Private startInSystray As Boolean = False
+
 #End Region
+
+    ''' <summary>
+    ''' Registers the boot start: the Run value starts LAUNCH_PATH with -atboottime, and
+    ''' InitApplication then decides with LaunchOnBoot whether a boot start goes on.
+    ''' </summary>
+    Private Sub RegisterBootStart()
+        Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").SetValue(REGISTER_RUN_VALUE_NAME, """" & LAUNCH_PATH & """ -atboottime")
+    End Sub
+
+#Region " Windows Form Designer generated code "
+
+    ''' <summary>
+    ''' Controls declared below stay Nothing until InitializeComponent has run, so no control may be
+    ''' used before that call.
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Managed components are released only on an explicit Dispose. On the finalizer path, when
+        ' disposing is False, other objects may already be finalized and are not touched.
+        If disposing Then
+            ' components stays Nothing when the designer created no container-owned components.
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        ' The base call always runs, whatever disposing is, so the window handle and the base
+        ' form's resources are released on both paths.
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents tlbLists As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tlbDownload As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tlbTabs As System.Windows.Forms.ToolBar
+    Friend WithEvents grpToolbar As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlWallpapers As System.Windows.Forms.Panel
+    Friend WithEvents pnlWallpapersLeft As System.Windows.Forms.Panel
+    Friend WithEvents pnlWallpapersRight As System.Windows.Forms.Panel
+    Friend WithEvents grpWallpapers As System.Windows.Forms.GroupBox
+    Friend WithEvents grpPreview As System.Windows.Forms.GroupBox
+    Friend WithEvents picPreview As System.Windows.Forms.PictureBox
+    Friend WithEvents grpWallpapersActions As System.Windows.Forms.GroupBox
+    Friend WithEvents tlbSettings As System.Windows.Forms.ToolBarButton
+    Friend WithEvents btnRemoveFile As System.Windows.Forms.Button
+    Friend WithEvents btnAddFile As System.Windows.Forms.Button
+    Friend WithEvents btnSetAsBackground As System.Windows.Forms.Button
+
+#End Region
+
+
+End Class
