@@ -150,9 +150,9 @@ Public Class DlgDownload
 
         Dim cFiles As List(Of DownloadFile) = curWallpaper.GetAllFiles
         Dim cWidth As Integer = 92
-        Dim cHeight As Integer = 8
-        Dim i As Integer = cHeight
-        Dim autoheight As Integer = 2
+        Dim firstLeft As Integer = 8
+        Dim checkBoxLeft As Integer = firstLeft
+        Dim checkBoxTop As Integer = 2
         Dim rowheight As Integer = 22
 
         Dim maxcolums As Integer = 3
@@ -161,16 +161,16 @@ Public Class DlgDownload
         For cf As Integer = 0 To cFiles.Count - 1
 
             If curcolum = maxcolums Then
-                i = cHeight
-                autoheight += rowheight
+                checkBoxLeft = firstLeft
+                checkBoxTop += rowheight
                 curcolum = 0
             End If
 
             cbFile = New CheckBox
             With cbFile
                 .AutoSize = True
-                .Left = i
-                .Top = autoheight
+                .Left = checkBoxLeft
+                .Top = checkBoxTop
                 .Visible = True
 
                 .Font = chkFont.Font
@@ -181,7 +181,7 @@ Public Class DlgDownload
             End With
             pnlSizes.Controls.Add(cbFile)
 
-            i += cWidth
+            checkBoxLeft += cWidth
             curcolum += 1
         Next
 
@@ -220,22 +220,22 @@ Public Class DlgDownload
         End If
 
         If img Is Nothing Then Exit Sub
-        Dim tHeight As Double = pnlPreview.Height / pnlPreview.Width
-        Dim iHeight As Double = img.Height / img.Width
+        Dim panelRatio As Double = pnlPreview.Height / pnlPreview.Width
+        Dim imgRatio As Double = img.Height / img.Width
 
-        If iHeight > tHeight Then
+        If imgRatio > panelRatio Then
             'scale according to height
-            Dim newWidth As Integer = CInt(Math.Round((pnlPreview.Height / iHeight), 0))
-            Dim width As Integer = pnlPreview.Width - newWidth
-            Dim right As Integer = CInt(Math.Ceiling(width / 2))
-            Dim left As Integer = CInt(Math.Floor(width / 2))
-            pnlPreview.Padding = New Padding(right, 0, left, 0)
+            Dim newWidth As Integer = CInt(Math.Round((pnlPreview.Height / imgRatio), 0))
+            Dim padWidth As Integer = pnlPreview.Width - newWidth
+            Dim left As Integer = CInt(Math.Ceiling(padWidth / 2))
+            Dim right As Integer = CInt(Math.Floor(padWidth / 2))
+            pnlPreview.Padding = New Padding(left, 0, right, 0)
         Else
             'scale according to width
-            Dim newHeigth As Integer = CInt(Math.Round((pnlPreview.Width * iHeight), 0))
-            Dim height As Integer = pnlPreview.Height - newHeigth
-            Dim top As Integer = CInt(Math.Ceiling(height / 2))
-            Dim bottom As Integer = CInt(Math.Floor(height / 2))
+            Dim newHeight As Integer = CInt(Math.Round((pnlPreview.Width * imgRatio), 0))
+            Dim padHeight As Integer = pnlPreview.Height - newHeight
+            Dim top As Integer = CInt(Math.Ceiling(padHeight / 2))
+            Dim bottom As Integer = CInt(Math.Floor(padHeight / 2))
             pnlPreview.Padding = New Padding(0, top, 0, bottom)
 
         End If
@@ -273,9 +273,9 @@ Public Class DlgDownload
             Exit Sub
         End If
 
-        Dim frmD As New DlgDownloadProgress(checkedFiles, SID)
-        frmD.ShowDialog(Me)
-        frmD.Dispose()
+        Dim dlgProgress As New DlgDownloadProgress(checkedFiles, SID)
+        dlgProgress.ShowDialog(Me)
+        dlgProgress.Dispose()
 
     End Sub
 

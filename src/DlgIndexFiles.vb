@@ -14,11 +14,11 @@ Public Class DlgIndexFiles
     End Sub
     Private Sub DlgIndexFiles_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires each time the form regains focus. The flag makes indexing run only once.
-        Static bTmp As Boolean = True
-        If bTmp = False Then
+        Static firstActivation As Boolean = True
+        If firstActivation = False Then
             Return
         End If
-        bTmp = False
+        firstActivation = False
 
         Dim filesList() As String = Directory.GetFiles(ModShared.WALLPAPER_DIRECTORY)
 

@@ -28,7 +28,7 @@ Public Class EventNotifier
     Public Event WallpaperNameChanged(ByVal w As Wallpaper)
     Public Event CategoryNameChanged(ByVal c As Category)
     Public Event PauseRandomizerChanged(ByVal paused As Boolean)
-    Public Event RandomizeIntervalChanged(ByVal minutes As Integer)
+    Public Event RandomizeIntervalChanged(ByVal seconds As Integer)
     Public Event RandomizeTypeChanged(ByVal rType As Settings.enumRandomize)
     Public Event PreviewSizeModeChanged(ByVal previewSizeMode As Settings.enumPreviewSizeMode)
     Public Event ListIsRenamed(ByVal oldname As String, ByVal newname As String)
@@ -55,8 +55,8 @@ Public Class EventNotifier
         RaiseEvent PauseRandomizerChanged(paused)
     End Sub
 
-    Public Sub RaiseEventRandomizeIntervalChanged(ByVal minutes As Integer)
-        RaiseEvent RandomizeIntervalChanged(minutes)
+    Public Sub RaiseEventRandomizeIntervalChanged(ByVal seconds As Integer)
+        RaiseEvent RandomizeIntervalChanged(seconds)
     End Sub
 
     Public Sub RaiseEventRandomizeTypeChanged(ByVal rType As Settings.enumRandomize)

@@ -38,25 +38,25 @@ Partial Public Class FrmMain
             If trvNode Is Nothing = False Then
                 ' Whatever node is hit, the item goes into the category GetFirstParentCategory
                 ' returns for it.
-                Dim fncat As Category = GetFirstParentCategory(trvNode)
+                Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 Dim bm As Bitmap = e.Data.GetData("System.Drawing.Bitmap", True)
                 Dim tmpFile As String = GetFirstAvailableFileName(WALLPAPER_DIRECTORY & "\" & DRAGDROPFILENAME, True)
                 ' Always written as JPEG, whatever format the dragged bitmap came from.
                 bm.Save(Path.GetFullPath(tmpFile), System.Drawing.Imaging.ImageFormat.Jpeg)
-                AddFiles(New String() {tmpFile}, fncat, False)
+                AddFiles(New String() {tmpFile}, targetCategory, False)
             Else
                 Beep()
             End If
         ElseIf e.Data.GetDataPresent(DataFormats.FileDrop, True) Then
             'Copy files from windows
-            Dim s() As String = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
+            Dim files() As String = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
             If trvNode Is Nothing = False Then
-                Dim fncat As Category = GetFirstParentCategory(trvNode)
+                Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 'Add the files
                 Dim tmpList As New ArrayList
                 'check if each file is an image or not
-                For Each str As String In s
+                For Each str As String In files
                     ' Loading each file is the image test: any file that throws is skipped without
                     ' a message.
                     Try
@@ -74,7 +74,7 @@ Partial Public Class FrmMain
                 Dim accepted() As String = DirectCast(tmpList.ToArray(GetType(String)), String())
                 ' If no dropped file loaded as an image, nothing is added.
                 If accepted.Length > 0 Then
-                    AddFiles(accepted, fncat, True)
+                    AddFiles(accepted, targetCategory, True)
                 Else
                     Beep()
                 End If
@@ -86,14 +86,14 @@ Partial Public Class FrmMain
             Dim wp As Wallpaper = e.Data.GetData("BrireRix.Wallpaper")
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
             If trvNode Is Nothing = False Then
-                Dim fncat As Category = GetFirstParentCategory(trvNode)
+                Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 ' A moved wallpaper goes to the end of the target category; dropping it inside its
                 ' current category is refused, so the order stays unchanged.
-                If wp.Parent Is fncat = False Then
+                If wp.Parent Is targetCategory = False Then
                     'Move wallpaper to end of collection
-                    If wp Is fncat = False Then
+                    If wp Is targetCategory = False Then
                         wp.Parent.Nodes.Remove(wp)
-                        fncat.Nodes.Add(wp)
+                        targetCategory.Nodes.Add(wp)
                         RaiseEvent ListIsDirty()
                     Else
                         Beep()
@@ -106,26 +106,27 @@ Partial Public Class FrmMain
             End If
         ElseIf e.Data.GetDataPresent("BrireRix.Category", True) Then
             'Category dragged in trvWallpaper
-            Dim c2 As Category = e.Data.GetData("BrireRix.Category")
+            Dim draggedCategory As Category = e.Data.GetData("BrireRix.Category")
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
             If trvNode Is Nothing = False Then
-                Dim fncat As Category = GetFirstParentCategory(trvNode)
-                ' Refused when fncat.IsChildOf(c2) is true, when c2 already sits directly in
-                ' fncat, or when fncat is c2 itself, so a category is never moved under itself.
-                If fncat.IsChildOf(c2) = False Then
-                    If c2.Parent Is fncat = False Then
-                        If c2 Is fncat = False Then
+                Dim targetCategory As Category = GetFirstParentCategory(trvNode)
+                ' Refused when targetCategory.IsChildOf(draggedCategory) is true, when draggedCategory
+                ' already sits directly in targetCategory, or when targetCategory is draggedCategory
+                ' itself, so a category is never moved under itself.
+                If targetCategory.IsChildOf(draggedCategory) = False Then
+                    If draggedCategory.Parent Is targetCategory = False Then
+                        If draggedCategory Is targetCategory = False Then
                             ' Root categories live both in cats and as top-level tree nodes, so
                             ' both must be removed; a nested one only needs detaching from its
                             ' parent.
-                            If c2.Parent Is Nothing = False Then
-                                c2.Parent.Nodes.Remove(c2)
+                            If draggedCategory.Parent Is Nothing = False Then
+                                draggedCategory.Parent.Nodes.Remove(draggedCategory)
                             Else
                                 'is in root
-                                cats.Remove(c2)
-                                trvWallpaper.Nodes.Remove(c2)
+                                cats.Remove(draggedCategory)
+                                trvWallpaper.Nodes.Remove(draggedCategory)
                             End If
-                            fncat.Nodes.Add(c2)
+                            targetCategory.Nodes.Add(draggedCategory)
                             RaiseEvent ListIsDirty()
                         Else
                             Beep()
@@ -230,7 +231,7 @@ Partial Public Class FrmMain
         ' Needs a selected node as target and an image on the clipboard; mnuFile_Popup uses the
         ' same condition to enable the menu item, so keep them matching.
         If trvWallpaper.SelectedNode Is Nothing = False AndAlso Clipboard.ContainsImage = True Then
-            Dim fncat As Category = GetFirstParentCategory(trvWallpaper.SelectedNode)
+            Dim targetCategory As Category = GetFirstParentCategory(trvWallpaper.SelectedNode)
             Dim img As Image = Clipboard.GetImage
             Dim ext As String = ".bmp"
             If ext.Length > 0 Then
@@ -242,7 +243,7 @@ Partial Public Class FrmMain
                     Dim f As String = WALLPAPER_DIRECTORY & "\" & dlg.FileName
                     img.Save(Path.GetFullPath(f), System.Drawing.Imaging.ImageFormat.Bmp)
                     img.Dispose()
-                    AddFiles(New String() {f}, fncat, False)
+                    AddFiles(New String() {f}, targetCategory, False)
                 End If
                 dlg.Dispose()
             Else

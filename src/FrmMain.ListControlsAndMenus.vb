@@ -74,11 +74,11 @@ Partial Public Class FrmMain
                             If s.FileExistsRule = Settings.enumFileExistsRule.Ask Then
                                 ' Ask what to do
 
-                                Dim w2 As New DlgFileExists(WALLPAPER_DIRECTORY & "\" & FileName, strFileName)
-                                w2.ShowDialog(Me)
-                                Dim result As DlgFileExists.EnumFileExistsAction = w2.Result
-                                Dim newName As String = w2.RenameTo
-                                w2.Dispose()
+                                Dim dlgExists As New DlgFileExists(WALLPAPER_DIRECTORY & "\" & FileName, strFileName)
+                                dlgExists.ShowDialog(Me)
+                                Dim result As DlgFileExists.EnumFileExistsAction = dlgExists.Result
+                                Dim newName As String = dlgExists.RenameTo
+                                dlgExists.Dispose()
 
                                 ' Yield, in the hope that we may free up some resources
                                 DisposePicImage()
@@ -340,14 +340,14 @@ Partial Public Class FrmMain
         If Me.trvWallpaper.SelectedNode Is Nothing Then
             MessageBox.Show("Please select an item in the list first.", "Nothing selected", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Else
-            Dim s As String = InputBox("Please enter a new name.", PROGRAMNAME, Me.trvWallpaper.SelectedNode.Text)
-            If s.Length > 0 Then
+            Dim newName As String = InputBox("Please enter a new name.", PROGRAMNAME, Me.trvWallpaper.SelectedNode.Text)
+            If newName.Length > 0 Then
                 If GetType(Category) Is Me.trvWallpaper.SelectedNode.GetType Then
                     Dim c As Category = DirectCast(Me.trvWallpaper.SelectedNode, Category)
-                    c.Text = s
+                    c.Text = newName
                 Else
                     Dim w As Wallpaper = DirectCast(Me.trvWallpaper.SelectedNode, Wallpaper)
-                    w.Text = s
+                    w.Text = newName
                 End If
             End If
         End If
@@ -617,10 +617,10 @@ Partial Public Class FrmMain
     Private Sub mnuDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDownload.Click
         Dim md5List As New List(Of String)
         If Settings.getInstance.HideDownloaded Then
-            Dim d2 As New DlgIndexFiles
-            d2.ShowDialog(Me)
-            If d2.DialogResult = DialogResult.OK Then
-                md5List = d2.MD5List
+            Dim dlgIndex As New DlgIndexFiles
+            dlgIndex.ShowDialog(Me)
+            If dlgIndex.DialogResult = DialogResult.OK Then
+                md5List = dlgIndex.MD5List
             Else
                 ' Don't open the dialog if the user choosed to cancel
                 Exit Sub
@@ -651,8 +651,8 @@ Partial Public Class FrmMain
 
         ' If the list is old, download the list before opening the wallpaper download dialog
         If bListIsOld Then
-            Dim dlg1 As New DlgDownloadList
-            If Not dlg1.ShowDialog(Me) = DialogResult.OK Then
+            Dim dlgList As New DlgDownloadList
+            If Not dlgList.ShowDialog(Me) = DialogResult.OK Then
                 ' Don't open the dialog if the user choosed to cancel
                 Exit Sub
             End If

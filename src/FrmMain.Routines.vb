@@ -15,7 +15,7 @@ Partial Public Class FrmMain
         tsOpen.PerformClick()
     End Sub
 
-    Private Sub ntfSystemInfo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ntfRandomizer.DoubleClick
+    Private Sub ntfRandomizer_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ntfRandomizer.DoubleClick
         randomizeNow()
     End Sub
 
@@ -165,23 +165,23 @@ Partial Public Class FrmMain
         If CBool(s.PreviewSizeMode = Settings.enumPreviewSizeMode.MaintainSizeRatio OrElse s.PreviewSizeMode = Settings.enumPreviewSizeMode.ScreenPreview) Then
             Dim scaleratioY As Double = (pnlPreview.Height / pnlPreview.Width)
             Dim imgratio As Double = img.Height / img.Width
-            Dim imgRealHeight As Integer
-            Dim imgRealWidth As Integer
+            Dim imgShownSize As Integer
+            Dim imgPadTotal As Integer
             ' Image relatively taller than the panel: pad left and right. Otherwise pad top and
             ' bottom.
-            If CBool(imgratio > scaleratioY) Then
-                imgRealHeight = CInt(Math.Round((pnlPreview.Height / imgratio), 0))
-                imgRealWidth = pnlPreview.Width - imgRealHeight
+            If imgratio > scaleratioY Then
+                imgShownSize = CInt(Math.Round((pnlPreview.Height / imgratio), 0))
+                imgPadTotal = pnlPreview.Width - imgShownSize
                 ' Ceiling and Floor split an odd remainder with the extra pixel on the left or
                 ' top: 7 gives 4 and 3.
-                Dim imgPadX As Integer = CInt(Math.Ceiling(imgRealWidth / 2))
-                Dim imgPadX2 As Integer = CInt(Math.Floor(imgRealWidth / 2))
+                Dim imgPadX As Integer = CInt(Math.Ceiling(imgPadTotal / 2))
+                Dim imgPadX2 As Integer = CInt(Math.Floor(imgPadTotal / 2))
                 pnlPreview.Padding = New Padding(imgPadX, 0, imgPadX2, 0)
             Else
-                imgRealWidth = CInt(Math.Round((pnlPreview.Width * imgratio), 0))
-                imgRealHeight = pnlPreview.Height - imgRealWidth
-                Dim imgPadY As Integer = CInt(Math.Ceiling(imgRealHeight / 2))
-                Dim imgPadY2 As Integer = CInt(Math.Floor(imgRealHeight / 2))
+                imgShownSize = CInt(Math.Round((pnlPreview.Width * imgratio), 0))
+                imgPadTotal = pnlPreview.Height - imgShownSize
+                Dim imgPadY As Integer = CInt(Math.Ceiling(imgPadTotal / 2))
+                Dim imgPadY2 As Integer = CInt(Math.Floor(imgPadTotal / 2))
                 pnlPreview.Padding = New Padding(0, imgPadY, 0, imgPadY2)
             End If
         ElseIf s.PreviewSizeMode = Settings.enumPreviewSizeMode.FullSize Then
@@ -362,15 +362,15 @@ Partial Public Class FrmMain
     Private Sub frmMain_ListIsDirty() Handles Me.ListIsDirty
         dirty = True
 
-        Dim sec As Integer = My.Computer.Clock.TickCount - lastSaveTime
+        Dim msSinceSave As Integer = My.Computer.Clock.TickCount - lastSaveTime
         ' Disabling before the new Interval is set makes the countdown start again from now. Every
         ' further change therefore pushes the pending save back.
         tmrSaveList.Enabled = False
 
-        If sec >= ModShared.SAVE_INTERVAL - ModShared.SAVE_DELAY Then
+        If msSinceSave >= ModShared.SAVE_INTERVAL - ModShared.SAVE_DELAY Then
             tmrSaveList.Interval = ModShared.SAVE_DELAY
         Else
-            tmrSaveList.Interval = ModShared.SAVE_INTERVAL - sec
+            tmrSaveList.Interval = ModShared.SAVE_INTERVAL - msSinceSave
         End If
         tmrSaveList.Enabled = True
     End Sub
@@ -406,9 +406,9 @@ Partial Public Class FrmMain
     ''' </summary>
     Public Function PreFilterMessage(ByRef m As System.Windows.Forms.Message) As Boolean _
             Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
-        Static WM_KEYDOWN As Integer = &H100
-        Static WM_KEYUP As Integer = &H101
-        Static VK_CONTROL As Integer = &H11
+        Const WM_KEYDOWN As Integer = &H100
+        Const WM_KEYUP As Integer = &H101
+        Const VK_CONTROL As Integer = &H11
 
         ' ActiveForm is Nothing while another application has focus, so shortcuts only fire while
         ' this window is in front.

@@ -127,10 +127,10 @@ Public Class ListManager
             Throw New Exception("SaveCurrentList failed, there is no current list defined.")
         End If
 
-        Dim tmpFile As String = LISTS_DIRECTORY & "\" & s.LastFileName
+        Dim listFile As String = LISTS_DIRECTORY & "\" & s.LastFileName
         Dim c As Categories = GetList(s.LastFileName)
 
-        Return SaveFile(c, tmpFile)
+        Return SaveFile(c, listFile)
     End Function
 
     ''' <summary>
