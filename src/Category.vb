@@ -123,11 +123,9 @@ Public Class Category
                 ' Wallpaper, anything else is cast to Category and throws InvalidCastException
                 ' if it is not one.
                 If Not tn_tag Is Nothing AndAlso tn_tag.GetType Is GetType(Wallpaper.WallpaperInfo) Then
-                    Dim tmp As Wallpaper = CType(tn, Wallpaper)
-                    Me.Nodes.Add(tmp)
+                    Me.Nodes.Add(CType(tn, Wallpaper))
                 Else
-                    Dim tmp As Category = CType(tn, Category)
-                    Me.Nodes.Add(tmp)
+                    Me.Nodes.Add(CType(tn, Category))
                 End If
             Next
         End If

@@ -48,8 +48,7 @@ Public Class DlgAbout
     ''' </summary>
     Private Sub lblContact_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblContact.LinkClicked, lblSupport.LinkClicked, lblWebsite.LinkClicked
 
-        Dim startinfo As New ProcessStartInfo(e.Link.LinkData.ToString)
-        Process.Start(startinfo)
+        Process.Start(New ProcessStartInfo(e.Link.LinkData.ToString))
 
     End Sub
 

@@ -32,9 +32,7 @@ Public Class DlgDownload
 
 
         If tn.GetType Is GetType(DownloadWallpaper) Then
-            With (CType(tn, DownloadWallpaper))
-                .CheckBestFile()
-            End With
+            CType(tn, DownloadWallpaper).CheckBestFile()
         End If
 
 
@@ -342,7 +340,7 @@ Public Class DlgDownload
 
         For i As Integer = dCats.Count - 1 To 0 Step -1
             If dCats(i).GetType Is GetType(DownloadCategory) Then
-                If CType(dCats(i), DownloadCategory).GetNodeCount(False) = 0 Then
+                If dCats(i).GetNodeCount(False) = 0 Then
                     dCats.Remove(dCats(i))
                 End If
             End If

@@ -86,20 +86,20 @@ Public Class DlgFileExists
             Dim top As Integer = pic.Top
 
             Dim maxRatio As Double = maxHeight / maxWidth
-            Dim currentRatio As Double = CType(newImg.Height, Double) / CType(newImg.Width, Double)
+            Dim currentRatio As Double = newImg.Height / newImg.Width
 
             If currentRatio < maxRatio Then
                 'width greater then height
-                pic.Height = CType(Math.Round(CType(pic.Width * currentRatio, Double), 0), Integer)
+                pic.Height = CType(Math.Round(pic.Width * currentRatio, 0), Integer)
             ElseIf currentRatio > maxRatio Then
                 'width less then height
-                pic.Width = CType(Math.Round(CType(pic.Height / currentRatio, Double), 0), Integer)
+                pic.Width = CType(Math.Round(pic.Height / currentRatio, 0), Integer)
             Else
                 'equal
             End If
 
-            pic.Left = CType(Math.Round(CType((maxWidth - pic.Width) / 2, Double), 2), Integer) + left
-            pic.Top = CType(Math.Round(CType((maxHeight - pic.Height) / 2, Double), 2), Integer) + top
+            pic.Left = CType(Math.Round((maxWidth - pic.Width) / 2, 2), Integer) + left
+            pic.Top = CType(Math.Round((maxHeight - pic.Height) / 2, 2), Integer) + top
             pic.Image = newImg
 
         Catch ex As System.Exception

@@ -15,7 +15,7 @@ Public Class DlgIndexFiles
     Private Sub DlgIndexFiles_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activated fires each time the form regains focus. The flag makes indexing run only once.
         Static firstActivation As Boolean = True
-        If firstActivation = False Then
+        If Not firstActivation Then
             Return
         End If
         firstActivation = False

@@ -10,8 +10,7 @@ Public Class DlgNagMessage
 
     Private Sub linkOrderNow_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkOrderNow.LinkClicked
         ' LinkData is the order URL set in Load.
-        Dim sInfo As New ProcessStartInfo(e.Link.LinkData.ToString())
-        Process.Start(sInfo)
+        Process.Start(New ProcessStartInfo(e.Link.LinkData.ToString()))
     End Sub
 
     Private Sub DlgNagMessage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

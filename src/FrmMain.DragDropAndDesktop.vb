@@ -35,7 +35,7 @@ Partial Public Class FrmMain
         If e.Data.GetDataPresent("System.Drawing.Bitmap", True) Then
             'Bitmap from browser
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
-            If trvNode Is Nothing = False Then
+            If trvNode IsNot Nothing Then
                 ' Whatever node is hit, the item goes into the category GetFirstParentCategory
                 ' returns for it.
                 Dim targetCategory As Category = GetFirstParentCategory(trvNode)
@@ -51,7 +51,7 @@ Partial Public Class FrmMain
             'Copy files from windows
             Dim files() As String = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
-            If trvNode Is Nothing = False Then
+            If trvNode IsNot Nothing Then
                 Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 'Add the files
                 Dim tmpList As New ArrayList
@@ -85,13 +85,13 @@ Partial Public Class FrmMain
             'Wallpaper dragged in trvWallpaper
             Dim wp As Wallpaper = e.Data.GetData("BrireRix.Wallpaper")
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
-            If trvNode Is Nothing = False Then
+            If trvNode IsNot Nothing Then
                 Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 ' A moved wallpaper goes to the end of the target category; dropping it inside its
                 ' current category is refused, so the order stays unchanged.
-                If wp.Parent Is targetCategory = False Then
+                If wp.Parent IsNot targetCategory Then
                     'Move wallpaper to end of collection
-                    If wp Is targetCategory = False Then
+                    If wp IsNot targetCategory Then
                         wp.Parent.Nodes.Remove(wp)
                         targetCategory.Nodes.Add(wp)
                         RaiseEvent ListIsDirty()
@@ -108,18 +108,18 @@ Partial Public Class FrmMain
             'Category dragged in trvWallpaper
             Dim draggedCategory As Category = e.Data.GetData("BrireRix.Category")
             Dim trvNode As TreeNode = GetTrvNodeAt(e.X, e.Y)
-            If trvNode Is Nothing = False Then
+            If trvNode IsNot Nothing Then
                 Dim targetCategory As Category = GetFirstParentCategory(trvNode)
                 ' Refused when targetCategory.IsChildOf(draggedCategory) is true, when draggedCategory
                 ' already sits directly in targetCategory, or when targetCategory is draggedCategory
                 ' itself, so a category is never moved under itself.
-                If targetCategory.IsChildOf(draggedCategory) = False Then
-                    If draggedCategory.Parent Is targetCategory = False Then
-                        If draggedCategory Is targetCategory = False Then
+                If Not targetCategory.IsChildOf(draggedCategory) Then
+                    If draggedCategory.Parent IsNot targetCategory Then
+                        If draggedCategory IsNot targetCategory Then
                             ' Root categories live both in cats and as top-level tree nodes, so
                             ' both must be removed; a nested one only needs detaching from its
                             ' parent.
-                            If draggedCategory.Parent Is Nothing = False Then
+                            If draggedCategory.Parent IsNot Nothing Then
                                 draggedCategory.Parent.Nodes.Remove(draggedCategory)
                             Else
                                 'is in root
@@ -169,15 +169,15 @@ Partial Public Class FrmMain
             ScreenToClient(trvWallpaper.Handle.ToInt32, p)
             'e.x is with respect to the screen, while treeview coordinates are with respect to the client area.
             Dim tn As System.Windows.Forms.TreeNode = trvWallpaper.GetNodeAt(p.X, p.Y)
-            If tn Is Nothing = False Then
-                If tn Is dropNode = False Then
+            If tn IsNot Nothing Then
+                If tn IsNot dropNode Then
                     dropNode = tn
                     hoverTime = My.Computer.Clock.TickCount
                 Else
                     ' Hovering 1500 ms or more over one node expands it.
                     If My.Computer.Clock.TickCount - hoverTime >= 1500 Then
                         'if mouse is over the same node for X milliseconds, expand it.
-                        If tn.IsExpanded = False Then
+                        If Not tn.IsExpanded Then
                             tn.Expand()
                         End If
                     End If
@@ -192,7 +192,7 @@ Partial Public Class FrmMain
             ScreenToClient(trvWallpaper.Handle.ToInt32, p)
             'e.x is with respect to the screen, while treeview coordinates are with respect to the client area.
             Dim tn As System.Windows.Forms.TreeNode = trvWallpaper.GetNodeAt(p.X, p.Y)
-            If tn Is Nothing = False Then
+            If tn IsNot Nothing Then
                 e.Effect = e.AllowedEffect
             End If
         End If
@@ -230,7 +230,7 @@ Partial Public Class FrmMain
     Private Sub PasteImageFromClipboard()
         ' Needs a selected node as target and an image on the clipboard; mnuFile_Popup uses the
         ' same condition to enable the menu item, so keep them matching.
-        If trvWallpaper.SelectedNode Is Nothing = False AndAlso Clipboard.ContainsImage = True Then
+        If trvWallpaper.SelectedNode IsNot Nothing AndAlso Clipboard.ContainsImage Then
             Dim targetCategory As Category = GetFirstParentCategory(trvWallpaper.SelectedNode)
             Dim img As Image = Clipboard.GetImage
             Dim ext As String = ".bmp"
@@ -259,21 +259,21 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub mnuFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile.Popup
-        mnuPasteFromClipboard.Enabled = trvWallpaper.SelectedNode Is Nothing = False AndAlso Clipboard.ContainsImage = True
+        mnuPasteFromClipboard.Enabled = trvWallpaper.SelectedNode IsNot Nothing AndAlso Clipboard.ContainsImage
     End Sub
 
     Private Sub setWallpaper(ByVal w As Wallpaper)
         SetWallpaperPosition(w.Position)
 
         ' A missing file leaves the desktop and lastWallpaper unchanged.
-        If System.IO.File.Exists(w.Filename) = False Then
+        If Not System.IO.File.Exists(w.Filename) Then
             MessageBox.Show("Could not set wallpaper." & vbNewLine & _
                                 "File not found: """ & w.Filename & """", PROGRAMNAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
         End If
 
         'bmp files can be copied directly, unless we want to show the calendar. a calendar requires bitmap operations.
-        If s.DrawCalendar = False AndAlso Path.GetExtension(w.Filename).ToLower.Equals(".bmp") Then
+        If Not s.DrawCalendar AndAlso Path.GetExtension(w.Filename).ToLower.Equals(".bmp") Then
             TryCopyFile(w.Filename, CURRENT_WALLPAPER_PATH, True)
         Else
             ' Every non-BMP file takes this path, because the file handed to SystemParametersInfo
@@ -301,7 +301,7 @@ Partial Public Class FrmMain
 
         ' Flag 3 combines SPIF_UPDATEINIFILE and SPIF_SENDWININICHANGE: the setting is stored in
         ' the user profile and other programs are told it changed.
-        Dim iRes As Integer = SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, CURRENT_WALLPAPER_PATH, 3)
+        SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, CURRENT_WALLPAPER_PATH, 3)
 
         ' Reached only after the wallpaper was applied, so the menu item reapplies a file that was
         ' set before.
@@ -325,12 +325,12 @@ Partial Public Class FrmMain
 
     Private Sub tmrNewVersion_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrNewVersion.Tick
         'is autoupdate enabled?
-        If s.AutoUpdate = False Then
+        If Not s.AutoUpdate Then
             Exit Sub
         End If
 
         'only check for new updates if the program is not busy (like while filemanager is running)
-        If Me.CanFocus = False AndAlso _
+        If Not Me.CanFocus AndAlso _
            Me.WindowState <> FormWindowState.Minimized Then
             Exit Sub
         End If
@@ -348,7 +348,6 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub mnuTips_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTips.Click
-        Dim d As New DlgTips
         DlgTips.ShowDialog(Me)
     End Sub
 
@@ -359,8 +358,7 @@ Partial Public Class FrmMain
         If firstTime Then
             firstTime = False
             'only show startup tips the very first time that user opens Bee
-            If s.ShowStartupTips AndAlso atBootTime = False AndAlso startInSystray = False Then
-                Dim d As New DlgTips
+            If s.ShowStartupTips AndAlso Not atBootTime AndAlso Not startInSystray Then
                 DlgTips.ShowDialog(Me)
             End If
         End If

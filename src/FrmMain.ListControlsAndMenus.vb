@@ -3,8 +3,6 @@ Imports System.Web
 
 Imports BrireRix.Wallpaper
 
-Imports EternalDynamic.Utility
-
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 

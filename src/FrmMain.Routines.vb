@@ -69,7 +69,7 @@ Partial Public Class FrmMain
     Private Sub RefreshWallpaperPosition()
         ' With no selection or a Category, every position item is cleared. The context menu below
         ' always mirrors the main menu.
-        If CBool(trvWallpaper.SelectedNode Is Nothing OrElse trvWallpaper.SelectedNode.GetType Is GetType(Category)) Then
+        If trvWallpaper.SelectedNode Is Nothing OrElse trvWallpaper.SelectedNode.GetType Is GetType(Category) Then
             mnuCenter.Checked = False
             mnuTile.Checked = False
             mnuStretch.Checked = False
@@ -77,11 +77,11 @@ Partial Public Class FrmMain
             mnuCustom.Checked = False
         ElseIf trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) Then
             Dim w As Wallpaper = trvWallpaper.SelectedNode
-            mnuCenter.Checked = CBool(w.Position = Wallpaper.enumWallpaperPosition.Center)
-            mnuTile.Checked = CBool(w.Position = Wallpaper.enumWallpaperPosition.Tile)
-            mnuStretch.Checked = CBool(w.Position = Wallpaper.enumWallpaperPosition.Stretch)
-            mnuZoom.Checked = CBool(w.Position = Wallpaper.enumWallpaperPosition.Zoom)
-            mnuCustom.Checked = CBool(w.Position = Wallpaper.enumWallpaperPosition.Custom)
+            mnuCenter.Checked = (w.Position = Wallpaper.enumWallpaperPosition.Center)
+            mnuTile.Checked = (w.Position = Wallpaper.enumWallpaperPosition.Tile)
+            mnuStretch.Checked = (w.Position = Wallpaper.enumWallpaperPosition.Stretch)
+            mnuZoom.Checked = (w.Position = Wallpaper.enumWallpaperPosition.Zoom)
+            mnuCustom.Checked = (w.Position = Wallpaper.enumWallpaperPosition.Custom)
         End If
         ctmCenter.Checked = mnuCenter.Checked
         ctmTile.Checked = mnuTile.Checked
@@ -92,14 +92,14 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub RefreshBackColorCheckBox()
-        If CBool(trvWallpaper.SelectedNode Is Nothing OrElse trvWallpaper.SelectedNode.GetType Is GetType(Category)) Then
+        If trvWallpaper.SelectedNode Is Nothing OrElse trvWallpaper.SelectedNode.GetType Is GetType(Category) Then
             mnuResetBackColor.Checked = False
             mnuBackColor.Checked = False
         ElseIf trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) Then
             Dim w As Wallpaper = CType(trvWallpaper.SelectedNode, Wallpaper)
             ' Reset is checked only when the ARGB is exactly &HFFFFFF, white with alpha 0. Opaque
             ' white, &HFFFFFFFF, counts as a custom colour.
-            mnuResetBackColor.Checked = CBool(w.CustomBackColor.ToArgb.Equals(&HFFFFFF))
+            mnuResetBackColor.Checked = w.CustomBackColor.ToArgb.Equals(&HFFFFFF)
             mnuBackColor.Checked = Not mnuResetBackColor.Checked
         End If
         ctmResetBackColor.Checked = mnuResetBackColor.Checked
@@ -107,44 +107,44 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub RefreshButtonsEnabled()
-        mnuCenter.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
-        mnuTile.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
-        mnuStretch.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
-        mnuZoom.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
-        mnuCustom.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        mnuCenter.Enabled = trvWallpaper.SelectedNode IsNot Nothing
+        mnuTile.Enabled = trvWallpaper.SelectedNode IsNot Nothing
+        mnuStretch.Enabled = trvWallpaper.SelectedNode IsNot Nothing
+        mnuZoom.Enabled = trvWallpaper.SelectedNode IsNot Nothing
+        mnuCustom.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         ctmCenter.Enabled = mnuCenter.Enabled
         ctmTile.Enabled = mnuTile.Enabled
         ctmStretch.Enabled = mnuStretch.Enabled
         ctmZoom.Enabled = mnuZoom.Enabled
         ctmCustom.Enabled = mnuCustom.Enabled
 
-        btnAddFile.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        btnAddFile.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         mnuAddWallpaper.Enabled = btnAddFile.Enabled
-        btnRenameItem.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        btnRenameItem.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         mnuRenameItem.Enabled = btnRenameItem.Enabled
-        btnRemoveFile.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        btnRemoveFile.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         mnuRemoveItem.Enabled = btnRemoveFile.Enabled
 
         ' Needs a Wallpaper node and a loaded preview, so a file that failed to load cannot be set
         ' as background.
-        btnSetAsBackground.Enabled = CBool(Not trvWallpaper.SelectedNode Is Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) AndAlso picPreview.Image IsNot Nothing)
+        btnSetAsBackground.Enabled = trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) AndAlso picPreview.Image IsNot Nothing
         mnuSetAsBackground.Enabled = btnSetAsBackground.Enabled
         ctmSetAsBackground.Enabled = btnSetAsBackground.Enabled
 
-        mnuBackColor.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        mnuBackColor.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         ctmBackColor.Enabled = mnuBackColor.Enabled
-        mnuResetBackColor.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        mnuResetBackColor.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         ctmResetBackColor.Enabled = mnuResetBackColor.Enabled
 
-        mnuToClipboard.Enabled = CBool(Not trvWallpaper.SelectedNode Is Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper))
-        mnuOpenFolder.Enabled = CBool(Not trvWallpaper.SelectedNode Is Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper))
+        mnuToClipboard.Enabled = trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper)
+        mnuOpenFolder.Enabled = trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper)
 
-        btnUp.Enabled = Not CBool(trvWallpaper.SelectedNode Is Nothing)
+        btnUp.Enabled = trvWallpaper.SelectedNode IsNot Nothing
         btnDown.Enabled = btnUp.Enabled
     End Sub
 
     Private Sub RefreshFileInfoRight()
-        If CBool(Not trvWallpaper.SelectedNode Is Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) AndAlso picPreview.Image IsNot Nothing) Then
+        If trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) AndAlso picPreview.Image IsNot Nothing Then
             lblFileInfoRight.Text = "Pixel Format: " & GetPixelFormatString(currentImagePixelFormat) & ControlChars.NewLine & ControlChars.NewLine & "Position: " & [Enum].GetName(GetType(Wallpaper.enumWallpaperPosition), CType(trvWallpaper.SelectedNode, Wallpaper).Position)
         Else
             lblFileInfoRight.Text = ""
@@ -162,7 +162,7 @@ Partial Public Class FrmMain
     Private Sub setPnlPreviewPadding(Optional ByVal img As Image = Nothing)
         If img Is Nothing Then img = picPreview.Image
         If img Is Nothing Then Exit Sub
-        If CBool(s.PreviewSizeMode = Settings.enumPreviewSizeMode.MaintainSizeRatio OrElse s.PreviewSizeMode = Settings.enumPreviewSizeMode.ScreenPreview) Then
+        If s.PreviewSizeMode = Settings.enumPreviewSizeMode.MaintainSizeRatio OrElse s.PreviewSizeMode = Settings.enumPreviewSizeMode.ScreenPreview Then
             Dim scaleratioY As Double = (pnlPreview.Height / pnlPreview.Width)
             Dim imgratio As Double = img.Height / img.Width
             Dim imgShownSize As Integer
@@ -222,7 +222,7 @@ Partial Public Class FrmMain
         Dim nothingToShow As Boolean = False
         Dim errorLoadingImage As Boolean = False
 
-        If CBool(trvWallpaper.SelectedNode Is Nothing OrElse Not trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper)) Then
+        If trvWallpaper.SelectedNode Is Nothing OrElse trvWallpaper.SelectedNode.GetType IsNot GetType(Wallpaper) Then
             nothingToShow = True
         Else
             Dim w As Wallpaper = trvWallpaper.SelectedNode
@@ -408,22 +408,21 @@ Partial Public Class FrmMain
             Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
         Const WM_KEYDOWN As Integer = &H100
         Const WM_KEYUP As Integer = &H101
-        Const VK_CONTROL As Integer = &H11
 
         ' ActiveForm is Nothing while another application has focus, so shortcuts only fire while
         ' this window is in front.
         If ActiveForm Is Nothing OrElse Not ActiveForm Is Me Then Return False
 
-        If CBool(m.Msg = WM_KEYDOWN AndAlso ModifierKeys = Keys.Control AndAlso (m.WParam.ToInt32 = Keys.Up OrElse m.WParam.ToInt32 = Keys.Down) AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then Return True
+        If m.Msg = WM_KEYDOWN AndAlso ModifierKeys = Keys.Control AndAlso (m.WParam.ToInt32 = Keys.Up OrElse m.WParam.ToInt32 = Keys.Down) AndAlso trvWallpaper.SelectedNode IsNot Nothing Then Return True
 
         ' Acting on key-up means a held key triggers its shortcut once, not once per auto-repeat.
         If m.Msg = WM_KEYUP Then
             If ModifierKeys = Keys.None Then
-                If CBool(m.WParam.ToInt32 = Keys.F2 AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                If m.WParam.ToInt32 = Keys.F2 AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     btnRenameItem.PerformClick()
-                ElseIf CBool(m.WParam.ToInt32 = Keys.Delete AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf m.WParam.ToInt32 = Keys.Delete AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     btnRemoveFile.PerformClick()
-                ElseIf CBool(m.WParam.ToInt32 = Keys.F5 AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf m.WParam.ToInt32 = Keys.F5 AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     btnAddFile.PerformClick()
                 ElseIf m.WParam.ToInt32 = Keys.F6 Then
                     btnAddCategory.PerformClick()
@@ -432,21 +431,21 @@ Partial Public Class FrmMain
             If ModifierKeys = Keys.Control Then
                 ' Letter keys have virtual-key codes equal to their uppercase ASCII codes, so Chr
                 ' of WParam gives the letter and LCase lets it match regardless of Shift.
-                If CBool(LCase(Chr(m.WParam.ToInt32)) = "c" AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                If LCase(Chr(m.WParam.ToInt32)) = "c" AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     mnuCenter.PerformClick()
-                ElseIf CBool(LCase(Chr(m.WParam.ToInt32)) = "t" AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf LCase(Chr(m.WParam.ToInt32)) = "t" AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     mnuTile.PerformClick()
-                ElseIf CBool(LCase(Chr(m.WParam.ToInt32)) = "s" AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf LCase(Chr(m.WParam.ToInt32)) = "s" AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     mnuStretch.PerformClick()
-                ElseIf CBool(LCase(Chr(m.WParam.ToInt32)) = "z" AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf LCase(Chr(m.WParam.ToInt32)) = "z" AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     mnuZoom.PerformClick()
-                ElseIf CBool(LCase(Chr(m.WParam.ToInt32)) = "u" AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf LCase(Chr(m.WParam.ToInt32)) = "u" AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     mnuCustom.PerformClick()
-                ElseIf CBool(m.WParam.ToInt32 = Keys.Up AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf m.WParam.ToInt32 = Keys.Up AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     btnUp.PerformClick()
-                ElseIf CBool(m.WParam.ToInt32 = Keys.Down AndAlso trvWallpaper.SelectedNode IsNot Nothing) Then
+                ElseIf m.WParam.ToInt32 = Keys.Down AndAlso trvWallpaper.SelectedNode IsNot Nothing Then
                     btnDown.PerformClick()
-                ElseIf CBool(LCase(Chr(m.WParam.ToInt32)) = "b" AndAlso trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper)) Then
+                ElseIf LCase(Chr(m.WParam.ToInt32)) = "b" AndAlso trvWallpaper.SelectedNode IsNot Nothing AndAlso trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) Then
                     btnSetAsBackground.PerformClick()
                 ElseIf LCase(Chr(m.WParam.ToInt32)) = "v" Then
                     mnuPasteFromClipboard.PerformClick()
@@ -485,8 +484,7 @@ Partial Public Class FrmMain
     Private Function GetTrvNodeAt(ByVal X As Integer, ByVal Y As Integer) As TreeNode
         Dim pt As New POINTAPI(X, Y)
         ScreenToClient(trvWallpaper.Handle.ToInt32, pt)
-        Dim tn As TreeNode = trvWallpaper.GetNodeAt(pt.X, pt.Y)
-        Return tn
+        Return trvWallpaper.GetNodeAt(pt.X, pt.Y)
     End Function
 
     ''' <summary>

@@ -335,7 +335,6 @@ Partial Public Class FrmMain
                 w.CustomHeight = customHeight
             End If
             w.Position = p
-            w = Nothing
         End If
         If trvWallpaper.SelectedNode.GetType Is GetType(Category) Then
             ' confirm if a category is involved
@@ -358,7 +357,6 @@ Partial Public Class FrmMain
                     w.CustomHeight = customHeight
                 End If
                 w.Position = p
-                w = Nothing
             End If
         Next
     End Sub

@@ -90,7 +90,7 @@ Public Class ListManager
         For Each temp In cat.Nodes
             If temp.GetType Is GetType(Wallpaper) Then
                 Dim wp As Wallpaper = CType(temp, Wallpaper)
-                If wp Is wall = False AndAlso _
+                If wp IsNot wall AndAlso _
                    wp.Filename.Equals(wall.Filename) Then
                     Return True
                 End If
@@ -107,7 +107,7 @@ Public Class ListManager
     Public Function NewList(ByVal name As String, Optional ByVal setAsCurrent As Boolean = True) As Categories
         If mLists.ContainsKey(name) Then Return Nothing
         Dim c As New Categories
-        If SaveFile(c, LISTS_DIRECTORY & "\" & name) = False Then
+        If Not SaveFile(c, LISTS_DIRECTORY & "\" & name) Then
             Return Nothing
         End If
         mLists.Add(name, c)
@@ -151,7 +151,7 @@ Public Class ListManager
         Next
 
         For Each w As Wallpaper In allWallpapers
-            If DeleteFile(w) = False Then
+            If Not DeleteFile(w) Then
                 'force saving the list. If not, the already deleted files will still be in the list.
                 SaveFile(c, LISTS_DIRECTORY & "\" & name)
                 Return False

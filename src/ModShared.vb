@@ -143,9 +143,7 @@ Module ModShared
     End Function
 
     Public Function GetFilesize(ByVal path As String) As Long
-        Dim fi As FileInfo = New FileInfo(path)
-        Dim size As Long = fi.Length
-        Return size
+        Return New FileInfo(path).Length
     End Function
 
     ''' <summary>Attempts to delete the specified file. If it fails for ANY reason the user is
@@ -926,11 +924,11 @@ Module ModShared
         ' parts of a second are ignored by this conversion. 
         ' if you'd like partial seconds included, change the return type
         ' to double
-        Seconds = CInt(TS.Days * 24 * 60 * 60)
-        Seconds += CInt(TS.Hours * 60 * 60)
-        Seconds += CInt(TS.Minutes * 60)
-        Seconds += CInt(TS.Seconds)
-        Return CInt(Seconds)
+        Seconds = TS.Days * 24 * 60 * 60
+        Seconds += TS.Hours * 60 * 60
+        Seconds += TS.Minutes * 60
+        Seconds += TS.Seconds
+        Return Seconds
     End Function
     Public Property LastStartupTime() As Integer
         Get

@@ -129,7 +129,7 @@ Public Class Settings
             Return mShowWarnings
         End Get
         Set(ByVal value As Boolean)
-            If mShowWarnings.Equals(value) = False Then
+            If Not mShowWarnings.Equals(value) Then
                 mShowWarnings = value
                 SaveToDisk()
             End If
@@ -299,7 +299,7 @@ Public Class Settings
     ''' </summary>
     Public ReadOnly Property RandomizerIsEnabled() As Boolean
         Get
-            Return PauseRandomizing = False AndAlso RandomizeType.Equals(enumRandomize.Minutes)
+            Return Not PauseRandomizing AndAlso RandomizeType.Equals(enumRandomize.Minutes)
         End Get
     End Property
     Public Property Seconds() As Integer

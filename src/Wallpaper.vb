@@ -58,8 +58,7 @@ Public Class Wallpaper
     ''' </summary>
     Public ReadOnly Property CustomRectangle() As Rectangle
         Get
-            Dim r As Rectangle = New Rectangle(CustomOffsetX, CustomOffsetY, CustomWidth, CustomHeight)
-            Return r
+            Return New Rectangle(CustomOffsetX, CustomOffsetY, CustomWidth, CustomHeight)
         End Get
     End Property
     ''' <summary>

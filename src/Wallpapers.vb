@@ -13,7 +13,7 @@ Public Class Wallpapers
             mAsc = asc
         End Sub
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-            If mAsc = True Then
+            If mAsc Then
                 Return CType(x, Wallpaper).Text.CompareTo(CType(y, Wallpaper).Text)
             Else
                 Return CType(y, Wallpaper).Text.CompareTo(CType(x, Wallpaper).Text)

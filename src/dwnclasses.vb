@@ -56,8 +56,7 @@ Public Class DownloadWallpaper
 
     Public ReadOnly Property CustomRectangle As Rectangle
         Get
-            Dim r As New Rectangle(CustomOffsetX, CustomOffsetY, CustomWidth, CustomHeight)
-            Return r
+            Return New Rectangle(CustomOffsetX, CustomOffsetY, CustomWidth, CustomHeight)
         End Get
     End Property
 
@@ -151,8 +150,7 @@ Public Class DownloadWallpaper
         ImageIndex = 1
         SelectedImageIndex = 1
 
-        Dim info As DownloadWallpaperInfo = New DownloadWallpaperInfo(foldername, pos, customOffsetX, customOffsetY, customWidth, customHeight, customBackColor)
-        Tag = info
+        Tag = New DownloadWallpaperInfo(foldername, pos, customOffsetX, customOffsetY, customWidth, customHeight, customBackColor)
     End Sub
 
     '*** DESERIALIZE
@@ -160,8 +158,7 @@ Public Class DownloadWallpaper
         ' Only the text and the image indexes set by this call remain. Tag is replaced on the next
         ' lines with the stored settings and files.
         MyClass.New(info.GetString("Text"), "", Wallpaper.enumWallpaperPosition.Stretch, 0, 0, 0, 0, &HFFFFFF)
-        Dim dwnwp As DownloadWallpaperInfo = DirectCast(info.GetValue("UserData", GetType(DownloadWallpaperInfo)), DownloadWallpaperInfo)
-        Tag = dwnwp
+        Tag = DirectCast(info.GetValue("UserData", GetType(DownloadWallpaperInfo)), DownloadWallpaperInfo)
     End Sub
 
     ''' <summary>
@@ -320,11 +317,9 @@ Public Class DownloadCategory
                 ' DownloadWallpaperInfo. Every other child is cast to DownloadCategory, so a
                 ' category may hold only these two node types.
                 If node.Tag IsNot Nothing AndAlso node.Tag.GetType() Is GetType(DownloadWallpaper.DownloadWallpaperInfo) Then
-                    Dim dwnwp As DownloadWallpaper = DirectCast(node, DownloadWallpaper)
-                    Nodes.Add(dwnwp)
+                    Nodes.Add(DirectCast(node, DownloadWallpaper))
                 Else
-                    Dim dwncat As DownloadCategory = DirectCast(node, DownloadCategory)
-                    Nodes.Add(dwncat)
+                    Nodes.Add(DirectCast(node, DownloadCategory))
                 End If
             Next
         End If
@@ -456,8 +451,7 @@ Public Class DownloadFile
         Get
             ' Folder and file name are URL-encoded so that spaces, "&" or "=" in them cannot split
             ' the query. HttpUtility encodes a space as "+".
-            Dim result As String = DOWNLOAD_WALLPAPER_URL & "?d=" & HttpUtility.UrlEncode(mWallpaper.FolderName) & "&f=" & HttpUtility.UrlEncode(FileName)
-            Return result
+            Return DOWNLOAD_WALLPAPER_URL & "?d=" & HttpUtility.UrlEncode(mWallpaper.FolderName) & "&f=" & HttpUtility.UrlEncode(FileName)
         End Get
     End Property
 
