@@ -25,26 +25,26 @@ Public Class DlgSettings
         ' Items are added in descending order because the DomainUpDown up arrow moves to the
         ' previous item. This way the up arrow raises the number. These ranges must match the min
         ' and max checks in dud_TextChanged.
-        Dim calendarHorizontal As Integer = 1000
+        Dim calendarHorizontal As Integer = MAX_CALENDAR_HORIZONTAL
         Do
             Me.dudCalendarHorizontal.Items.Add(calendarHorizontal)
             calendarHorizontal -= 1
-        Loop Until calendarHorizontal < 0
+        Loop Until calendarHorizontal < MIN_CALENDAR_HORIZONTAL
 
-        Dim calendarVertical As Integer = 1000
+        Dim calendarVertical As Integer = MAX_CALENDAR_VERTICAL
         Do
             Me.dudCalendarVertical.Items.Add(calendarVertical)
             calendarVertical -= 1
-        Loop Until calendarVertical < 0
+        Loop Until calendarVertical < MIN_CALENDAR_VERTICAL
 
-        Dim calendarSize As Integer = 3000
+        Dim calendarSize As Integer = MAX_CALENDAR_ZOOM
         Do
             Me.dudCalendarZoom.Items.Add(calendarSize)
             calendarSize -= 1
-        Loop Until calendarSize < 1
+        Loop Until calendarSize < MIN_CALENDAR_ZOOM
 
         ' # Set up the Selection Incrementer
-        Dim numItems As Integer = 1440
+        Dim numItems As Integer = TIME_MAX_VALUE
         Do
             Me.dudTime.Items.Add(numItems)
             numItems -= 1
@@ -249,20 +249,20 @@ Public Class DlgSettings
         ' match the values set by Restore Defaults.
         If dud Is dudTime Then
             minValue = 1
-            maxValue = 1440
+            maxValue = TIME_MAX_VALUE
             defaultValue = 1
         ElseIf dud Is dudCalendarHorizontal Then ' Special case
-            minValue = 0
-            maxValue = 1000
-            defaultValue = 994
+            minValue = MIN_CALENDAR_HORIZONTAL
+            maxValue = MAX_CALENDAR_HORIZONTAL
+            defaultValue = DEFAULT_CALENDAR_HORIZONTAL
         ElseIf dud Is dudCalendarVertical Then ' Special case
-            minValue = 0
-            maxValue = 1000
-            defaultValue = 7
+            minValue = MIN_CALENDAR_VERTICAL
+            maxValue = MAX_CALENDAR_VERTICAL
+            defaultValue = DEFAULT_CALENDAR_VERTICAL
         ElseIf dud Is dudCalendarZoom Then ' Special case
-            minValue = 1
-            maxValue = 3000
-            defaultValue = 100
+            minValue = MIN_CALENDAR_ZOOM
+            maxValue = MAX_CALENDAR_ZOOM
+            defaultValue = DEFAULT_CALENDAR_ZOOM
         End If
 
         ' # Clear -- do nothing
@@ -351,17 +351,17 @@ Public Class DlgSettings
     Private Sub btnCalendarDefaults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreDefaults.Click
 
         ' Radio buttons
-        radioRandomizeStartup.Checked = [Settings].enumRandomize.Minutes.Equals([Settings].enumRandomize.AtStartup)
-        radioRandomizeDont.Checked = [Settings].enumRandomize.Minutes.Equals([Settings].enumRandomize.Dont)
-        radioRandomizeMinutes.Checked = [Settings].enumRandomize.Minutes.Equals([Settings].enumRandomize.Minutes)
+        radioRandomizeStartup.Checked = DEFAULT_RANDOMIZE_TYPE.Equals([Settings].enumRandomize.AtStartup)
+        radioRandomizeDont.Checked = DEFAULT_RANDOMIZE_TYPE.Equals([Settings].enumRandomize.Dont)
+        radioRandomizeMinutes.Checked = DEFAULT_RANDOMIZE_TYPE.Equals([Settings].enumRandomize.Minutes)
 
         ' minutes
         dudTime.SelectedItem = 30
         cboTime.SelectedIndex = 1
 
-        chkPauseRandomizing.Checked = False
-        cmbOptionsPosition.SelectedItem = Wallpaper.enumWallpaperPosition.Stretch
-        radioChecked.Checked = True
+        chkPauseRandomizing.Checked = DEFAULT_PAUSE_RANDOMIZING
+        cmbOptionsPosition.SelectedItem = DEFAULT_DEFAULT_WALLPAPER_POSITION
+        radioChecked.Checked = DEFAULT_WALLPAPERS_CHECKED_ON_ADD
         radioUnchecked.Checked = False
         radioMaintainSizeRatio.Checked = False
         radioFullSize.Checked = False
@@ -371,16 +371,16 @@ Public Class DlgSettings
         radioFileExistsSkip.Checked = False
         radioFileExistsRename.Checked = False
         radioFileExistsOverwrite.Checked = False
-        chkSeparateCategory.Checked = False
-        chkDownloadAllSizes.Checked = False
-        chkOnWindowsStartup.Checked = True
-        chkCopyWallpapers.Checked = True
-        chkAddDate.Checked = True
-        dudCalendarHorizontal.SelectedItem = 994
-        dudCalendarVertical.SelectedItem = 7
-        dudCalendarZoom.SelectedItem = 100
-        chkAutoUpdate.Checked = True
-        chkHideDownloaded.Checked = False
+        chkSeparateCategory.Checked = DEFAULT_DWN_SEPARATE_CATEGORIES
+        chkDownloadAllSizes.Checked = DEFAULT_DOWNLOAD_ALL
+        chkOnWindowsStartup.Checked = DEFAULT_LAUNCH_ON_BOOT
+        chkCopyWallpapers.Checked = DEFAULT_COPY_WALLPAPER_ON_ADD
+        chkAddDate.Checked = DEFAULT_DRAWCALENDAR
+        dudCalendarHorizontal.SelectedItem = DEFAULT_CALENDAR_HORIZONTAL
+        dudCalendarVertical.SelectedItem = DEFAULT_CALENDAR_VERTICAL
+        dudCalendarZoom.SelectedItem = DEFAULT_CALENDAR_ZOOM
+        chkAutoUpdate.Checked = DEFAULT_AUTO_UPDATE
+        chkHideDownloaded.Checked = DEFAULT_HIDE_DOWNLOADED
 
     End Sub
 End Class

@@ -299,9 +299,9 @@ Partial Public Class FrmMain
             End Try
         End If
 
-        ' Flag 3 combines SPIF_UPDATEINIFILE and SPIF_SENDWININICHANGE: the setting is stored in
-        ' the user profile and other programs are told it changed.
-        SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, CURRENT_WALLPAPER_PATH, 3)
+        ' SPIF_UPDATEINIFILE and SPIF_SENDWININICHANGE: the setting is stored in the user profile
+        ' and other programs are told it changed.
+        SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, CURRENT_WALLPAPER_PATH, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
 
         ' Reached only after the wallpaper was applied, so the menu item reapplies a file that was
         ' set before.

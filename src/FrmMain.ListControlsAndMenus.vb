@@ -9,7 +9,7 @@ Partial Public Class FrmMain
 #Region " File and List Controls "
 
 #Region " Adding & Downloading Files "
-    Private Sub AddFiles(ByVal strFileNames() As String, ByVal c As Category, ByVal alwaysCopy As Boolean, ByVal position As Wallpaper.enumWallpaperPosition, Optional ByVal customOffsetX As Integer = 0, Optional ByVal customOffsetY As Integer = 0, Optional ByVal customWidth As Integer = 0, Optional ByVal customHeight As Integer = 0, Optional ByVal customBackColor As Integer = &HFFFFFF)
+    Private Sub AddFiles(ByVal strFileNames() As String, ByVal c As Category, ByVal alwaysCopy As Boolean, ByVal position As Wallpaper.enumWallpaperPosition, Optional ByVal customOffsetX As Integer = 0, Optional ByVal customOffsetY As Integer = 0, Optional ByVal customWidth As Integer = 0, Optional ByVal customHeight As Integer = 0, Optional ByVal customBackColor As Integer = NO_BACKCOLOR_VALUE)
 
         ' Set up routine variables
         Dim listIsDirty As Boolean = False
@@ -532,7 +532,7 @@ Partial Public Class FrmMain
     End Sub
 
     Private Sub mnuResetBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuResetBackColor.Click
-        Me.setCurrentItemBackColor(Color.FromArgb(&HFFFFFF))
+        Me.setCurrentItemBackColor(Color.FromArgb(NO_BACKCOLOR_VALUE))
     End Sub
 
 #End Region

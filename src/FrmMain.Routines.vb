@@ -97,9 +97,9 @@ Partial Public Class FrmMain
             mnuBackColor.Checked = False
         ElseIf trvWallpaper.SelectedNode.GetType Is GetType(Wallpaper) Then
             Dim w As Wallpaper = CType(trvWallpaper.SelectedNode, Wallpaper)
-            ' Reset is checked only when the ARGB is exactly &HFFFFFF, white with alpha 0. Opaque
-            ' white, &HFFFFFFFF, counts as a custom colour.
-            mnuResetBackColor.Checked = w.CustomBackColor.ToArgb.Equals(&HFFFFFF)
+            ' Reset is checked only when the ARGB is exactly NO_BACKCOLOR_VALUE (&HFFFFFF), white
+            ' with alpha 0. Opaque white, &HFFFFFFFF, counts as a custom colour.
+            mnuResetBackColor.Checked = w.CustomBackColor.ToArgb.Equals(NO_BACKCOLOR_VALUE)
             mnuBackColor.Checked = Not mnuResetBackColor.Checked
         End If
         ctmResetBackColor.Checked = mnuResetBackColor.Checked

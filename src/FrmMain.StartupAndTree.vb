@@ -653,7 +653,7 @@ Partial Public Class FrmMain
     Private Sub AddFiles(ByVal strFileNames() As String, ByVal c As Category, ByVal alwaysCopy As Boolean)
         ' Files are added at the default position from the settings, with zero custom offsets and
         ' size.
-        AddFiles(strFileNames, c, alwaysCopy, s.DefaultPosition, 0, 0, 0, 0, &HFFFFFF)
+        AddFiles(strFileNames, c, alwaysCopy, s.DefaultPosition, 0, 0, 0, 0, NO_BACKCOLOR_VALUE)
     End Sub
 
 End Class

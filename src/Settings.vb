@@ -54,37 +54,37 @@ Public Class Settings
     ''' reads, such as mFileExistsRule and mPreviewSizeMode, come back with these defaults after
     ''' a load.
     ''' </summary>
-    Private mDrawCalendar As Boolean = True
-    Private mRandomizeType As enumRandomize = enumRandomize.Minutes
+    Private mDrawCalendar As Boolean = DEFAULT_DRAWCALENDAR
+    Private mRandomizeType As enumRandomize = DEFAULT_RANDOMIZE_TYPE
     ''' <summary>
     ''' 1800 seconds is a 30 minute interval.
     ''' </summary>
-    Private mSeconds As Integer = 1800
+    Private mSeconds As Integer = DEFAULT_SECONDS
     Private mLastFileName As String = ""
-    Private mPauseRandomizing As Boolean = False
-    Private mPosition As Wallpaper.enumWallpaperPosition = Wallpaper.enumWallpaperPosition.Stretch
-    Private mWallpapersCheckedOnAdd As Boolean = True
+    Private mPauseRandomizing As Boolean = DEFAULT_PAUSE_RANDOMIZING
+    Private mPosition As Wallpaper.enumWallpaperPosition = DEFAULT_DEFAULT_WALLPAPER_POSITION
+    Private mWallpapersCheckedOnAdd As Boolean = DEFAULT_WALLPAPERS_CHECKED_ON_ADD
     Private mUsername As String = ""
     Private mSerial As String = ""
-    Private mFileExistsRule As enumFileExistsRule = enumFileExistsRule.Ask
-    Private mLaunchOnBoot As Boolean = True
-    Private mCopyWallpaperOnAdd As Boolean = True
-    Private mPreviewSizeMode As enumPreviewSizeMode = enumPreviewSizeMode.ScreenPreview
-    Private mDwnSeparateCategories As Boolean = False
-    Private mDwnDownloadAll As Boolean = False
+    Private mFileExistsRule As enumFileExistsRule = DEFAULT_FILE_EXISTS_RULE
+    Private mLaunchOnBoot As Boolean = DEFAULT_LAUNCH_ON_BOOT
+    Private mCopyWallpaperOnAdd As Boolean = DEFAULT_COPY_WALLPAPER_ON_ADD
+    Private mPreviewSizeMode As enumPreviewSizeMode = DEFAULT_PREVIEW_SIZE_MODE
+    Private mDwnSeparateCategories As Boolean = DEFAULT_DWN_SEPARATE_CATEGORIES
+    Private mDwnDownloadAll As Boolean = DEFAULT_DOWNLOAD_ALL
     Private mLastRandomizeTimestamp As Integer = 0
-    Private mCalendarHorizontal As Integer = 994
-    Private mCalendarVertical As Integer = 7
-    Private mCalendarZoom As Integer = 100
+    Private mCalendarHorizontal As Integer = DEFAULT_CALENDAR_HORIZONTAL
+    Private mCalendarVertical As Integer = DEFAULT_CALENDAR_VERTICAL
+    Private mCalendarZoom As Integer = DEFAULT_CALENDAR_ZOOM
     Private mShowWarnings As Boolean = True
-    Private mAutoUpdate As Boolean = True
+    Private mAutoUpdate As Boolean = DEFAULT_AUTO_UPDATE
     ''' <summary>
     ''' This is set from Date.Now when the object is built. A loaded file then overwrites it
     ''' with the stored value.
     ''' </summary>
     Private mLastCheckForNewVersion As Integer = UnixTimestamp(Date.Now)
-    Private mHideDownloaded As Boolean = False
-    Private mShowStartupTips As Boolean = True
+    Private mHideDownloaded As Boolean = DEFAULT_HIDE_DOWNLOADED
+    Private mShowStartupTips As Boolean = DEFAULT_SHOW_STARTUP_TIPS
 
     ''' <summary>
     ''' This setter, along with ShowWarnings, LaunchOnBoot and LastFileName, writes the file

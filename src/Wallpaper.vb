@@ -166,7 +166,7 @@ Public Class Wallpaper
     ''' saved.
     ''' </summary>
     Public Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
-        Me.New(info.GetString("Text"), "", enumWallpaperPosition.Stretch, False, 0, 0, 0, 0, &HFFFFFF)
+        Me.New(info.GetString("Text"), "", enumWallpaperPosition.Stretch, False, 0, 0, 0, 0, NO_BACKCOLOR_VALUE)
 
         Me.Checked = info.GetBoolean("IsChecked")
         Me.Tag = CType(info.GetValue("UserData", GetType(WallpaperInfo)), WallpaperInfo)

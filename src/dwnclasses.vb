@@ -157,7 +157,7 @@ Public Class DownloadWallpaper
     Public Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
         ' Only the text and the image indexes set by this call remain. Tag is replaced on the next
         ' lines with the stored settings and files.
-        MyClass.New(info.GetString("Text"), "", Wallpaper.enumWallpaperPosition.Stretch, 0, 0, 0, 0, &HFFFFFF)
+        MyClass.New(info.GetString("Text"), "", Wallpaper.enumWallpaperPosition.Stretch, 0, 0, 0, 0, NO_BACKCOLOR_VALUE)
         Tag = DirectCast(info.GetValue("UserData", GetType(DownloadWallpaperInfo)), DownloadWallpaperInfo)
     End Sub
 
@@ -229,10 +229,10 @@ Public Class DownloadWallpaper
             Next
             list.Sort(New DownloadFile.DownloadFileComparerSizes(True))
             For i As Integer = 0 To list.Count - 1
-                ' Indexer 9 is PaddedKey(9), which left-pads keys to nine characters, so "800x600"
-                ' becomes "  800x600" and lines up with "1920x1080". Two spaces separate the
-                ' entries.
-                s &= list(i)(9) & Space(2)
+                ' The indexer is PaddedKey(DimentionsFormated), which left-pads keys to nine
+                ' characters, so "800x600" becomes "  800x600" and lines up with "1920x1080". Two
+                ' spaces separate the entries.
+                s &= list(i)(FieldNames.DimentionsFormated) & Space(2)
             Next
             Return s
         End Get
