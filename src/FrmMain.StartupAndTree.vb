@@ -1,19 +1,15 @@
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
     Implements IMessageFilter
-    'event
 
+    'wallpapers list dirty state (may have been item(s) changed, no save has occured for wallpapers)
     Public Event ListIsDirty As ListIsDirtyEventHandler
     Public Event ListIsClean As ListIsCleanEventHandler
+    'wallpapers list has content (1 or more items)
     Public Event ListContentsChanged As ListContentsChangedEventHandler
+    'selected wallpaper changed
     Public Event SelectedNodeChanged As SelectedNodeChangedEventHandler
     Public Event ListChanged As ListChangedEventHandler
-
-    ' objects
-
-    ' variables
-
-    ' controls
 
     Private Sub InitApplication(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

@@ -28,12 +28,6 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Int32, ByVal uParam As Int32, ByVal lpvParam As String, ByVal fuWinIni As Int32) As Int32
 
-    'wallpapers list dirty state (may have been item(s) changed, no save has occured for wallpapers)
-
-    'wallpapers list has content (1 or more items)
-
-    'selected wallpaper changed
-
     'used during dragging
     Private Declare Function ScreenToClient Lib "user32" (ByVal hwnd As Integer, ByRef lpPoint As POINTAPI) As Integer
     Private currentImagePixelFormat As System.Drawing.Imaging.PixelFormat

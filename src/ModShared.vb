@@ -578,7 +578,7 @@ Module ModShared
         End If
         Return resultImage
     End Function
-    ''' <summary>Private helper sub for GetScireenBitmap</summary>
+    ''' <summary>Private helper sub for GetScreenBitmap</summary>
     ''' <param name="img">image to use</param>
     ''' <param name="backColor">The background color</param>
     ''' <returns>The resulting bitmap</returns>
@@ -601,7 +601,7 @@ Module ModShared
     Public Function GetThumbnailImageAbortFunction() As Boolean
         Return False
     End Function
-    ''' <summary>Private helper sub for GetScireenBitmap</summary>
+    ''' <summary>Private helper sub for GetScreenBitmap</summary>
     ''' <param name="img">image to use</param>
     ''' <param name="backColor">The background color</param>
     ''' <returns>The resulting bitmap</returns>
@@ -619,7 +619,7 @@ Module ModShared
         g.Dispose()
         Return resultBmp
     End Function
-    ''' <summary>Private helper sub for GetScireenBitmap</summary>
+    ''' <summary>Private helper sub for GetScreenBitmap</summary>
     ''' <param name="img">image to use</param>
     ''' <param name="backColor">The background color</param>
     ''' <returns>The resulting bitmap</returns>
@@ -655,7 +655,7 @@ Module ModShared
         g.Dispose()
         Return resultBmp
     End Function
-    ''' <summary>Private helper sub for GetScireenBitmap</summary>
+    ''' <summary>Private helper sub for GetScreenBitmap</summary>
     ''' <param name="img">image to use</param>
     ''' <param name="backColor">The background color</param>
     ''' <returns>The resulting bitmap</returns>
@@ -689,7 +689,7 @@ Module ModShared
         g.Dispose()
         Return resultBmp
     End Function
-    ''' <summary>Private helper sub for GetScireenBitmap</summary>
+    ''' <summary>Private helper sub for GetScreenBitmap</summary>
     ''' <param name="img">image to use</param>
     ''' <param name="backColor">The background color</param>
     ''' <param name="rect">Custom rectangle</param>

@@ -173,16 +173,16 @@ Public Class Wallpaper
     End Sub
 
     ''' <summary>
-    ''' This walks the whole Parent chain, so it returns True for any ancestor, not only the
-    ''' direct parent. It returns False when node is the wallpaper itself or Nothing.
-    ''' </summary>
-    ''' <summary>
     ''' Writes what the deserialization constructor reads (Mono's TreeNode writes other names).
     ''' </summary>
     Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
         SerializeTreeNode(Me, info)
     End Sub
 
+    ''' <summary>
+    ''' This walks the whole Parent chain, so it returns True for any ancestor, not only the
+    ''' direct parent. It returns False when node is the wallpaper itself or Nothing.
+    ''' </summary>
     Public Function IsChildOf(ByVal node As TreeNode) As Boolean
         If node Is Nothing Then Return False
         Dim p As System.Windows.Forms.TreeNode = Me
