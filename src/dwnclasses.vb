@@ -571,8 +571,6 @@ Public Class DownloadFile
     Public Class DownloadFileComparerBestSize
         Implements IComparer(Of DownloadFile)
 
-        Private mAsc As Boolean
-
         Public Function Compare(ByVal x As DownloadFile, ByVal y As DownloadFile) As Integer Implements IComparer(Of DownloadFile).Compare
             ' Closeness of aspect ratio wins over size. Example on a 1920x1080 screen: 1280x720
             ' has ratio gap 0 and pixel gap 1,152,000, while 1920x1200 has ratio gap about 0.18,
